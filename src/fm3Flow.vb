@@ -58,8 +58,8 @@ Public Class fm3Flow
         With Me.FlowLocal
             Me.dgvFlow.RowHeadersWidth = 90
             ' At least two rows are shown even when there are no cross-sections. Only rows below
-            ' nXST are filled.
-            Me.dgvFlow.RowCount = Math.Max(2, .nXST)
+            ' nXST are filled, and the grid's empty new row follows them.
+            Me.dgvFlow.RowCount = Math.Max(2, .nXST + 1)
             Me.dgvFlow.ColumnCount = 12
             For i = 0 To .nXST - 1
                 Me.dgvFlow.Rows(i).HeaderCell.Value = CStr(i + 1)
@@ -85,8 +85,6 @@ Public Class fm3Flow
                 .Columns(i).SortMode = DataGridViewColumnSortMode.NotSortable
             Next
             ' Columns 9 and 10 are kept but hidden. Their values still go through SaveVariables.
-            .Columns(9).Width = 0
-            .Columns(10).Width = 0
             .Columns(9).Visible = False
             .Columns(10).Visible = False
             .Columns(0).HeaderText = "description"
@@ -281,7 +279,7 @@ Public Class fm3Flow
     ''' with history [A,B,C] and current = 1, a change removes C, adds D at index 2, and sets
     ''' current to 2.
     ''' </summary>
-    Private Sub undoPrepare()
+    Private Sub undoPrepare() Handles dgvFlow.CellEndEdit
         Call SaveVariables()
         'test if there was a change in Flow, if not exit
         If cs3Flow.Equal(FlowLocal, Me.FlowArray(current)) = True Then

@@ -23,7 +23,7 @@ Public Class fm4Hydrology
         cs4Hydrology.Copy(HydrologyArray.Item(current), HydrologyLocal)
         Dim dgiHydrology = HydrologyLocal
         If dgiHydrology.FileName = "" Then
-            SaveHydrologyAsToolStripMenuItem.Enabled = False
+            SaveHydrologyToolStripMenuItem.Enabled = False
         End If
         ' PRIN is reset to 0 each time a history entry is shown, and it is later passed to
         ' ReadHydrology and WriteHydrology.
@@ -36,8 +36,8 @@ Public Class fm4Hydrology
         Dim dgiHydrology = HydrologyLocal
         Dim dgv = dgvHydrology
         ' Always shows at least two rows, so an empty data set (nXHY = 0) still gives editable
-        ' rows.
-        dgv.RowCount = Math.Max(2, dgiHydrology.nXHY)
+        ' rows. The grid's empty new row follows the nXHY data rows.
+        dgv.RowCount = Math.Max(2, dgiHydrology.nXHY + 1)
         dgv.ColumnCount = 4
         For i = 0 To dgiHydrology.nXHY - 1
             dgv.Rows(i).HeaderCell.Value = CStr(i + 1)
@@ -222,7 +222,7 @@ Public Class fm4Hydrology
     ''' Entries after current are dropped first, so a new edit after an undo discards the redo
     ''' branch.
     ''' </summary>
-    Private Sub undoPrepare()
+    Private Sub undoPrepare() Handles dgvHydrology.CellEndEdit
         SaveVariables()
         If cs4Hydrology.Equal(HydrologyLocal, HydrologyArray.Item(current)) Then
         Else
