@@ -110,6 +110,19 @@ Public Class fm0SRHMMainMenu
     End Sub
 
 
+    Private Sub menuSaveProject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuSaveProject.Click
+        ' Saves like Save Project As, to the project file already named.
+        Try
+            OutputFileName = ProjectFileName.Substring(0, ProjectFileName.Length - 3) + "dat"
+            FileOpen(1, ProjectFileName, OpenMode.Output)
+            PrintLine(1, InputFileName)
+            WriteInputFile(OutputFileName, ModelParameter, Sediment, Flow, Hydrology, PRIN)
+        Catch ex As Exception
+            MsgBox("error opening file.")
+        Finally
+            FileClose(1)
+        End Try
+    End Sub
 
     Private Sub menuInput_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuInput.Click
         OpenFileDialog1.Filter = "Data files (*.DAT)|*.dat|Text files (*.TXT)|*.txt"

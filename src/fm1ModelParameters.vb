@@ -133,6 +133,8 @@ Public Class fm1ModelParameters
         'end read
 
         iPosition = 0
+        ' The file's title replaces the one held, as when the whole input file is read.
+        ModelParameterLocal.Title = ""
         Try
 
             MsgBox(OpenFileDialog1.FileName)
@@ -144,7 +146,10 @@ Public Class fm1ModelParameters
             FileClose(1)
         End Try
 
-        Call updatefm1ModelParameter()
+        ' Shows what was read, then records it as the next undo step.
+        rtbProjectTitle.Text = ModelParameterLocal.Title
+        rbMetric.Checked = (ModelParameterLocal.iMetric = 1)
+        rbEnglish.Checked = Not rbMetric.Checked
         undoPrepare()
     End Sub
 

@@ -42,7 +42,50 @@ Public Class MainWindowTests
         main.MenuDischarge.PerformClick()
         Dim plot = Application.OpenForms.OfType(Of fmPlot)().Last()
         Assert.Equal(3, plot.ZedGraphControl1.GraphPane.CurveList.Count)
+        Dim figure = Path.ChangeExtension(TempFile(), ".bmp")
+        Using d As New Dialogs(figure)
+            plot.ExportFigureToolStripMenuItem.PerformClick()
+        End Using
+        Assert.True(New FileInfo(figure).Length > 0)
         plot.Close()
+        main.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub Check_ListsTheBadCrossSection_AndRunStaysDisabled()
+        Dim input = TempFile(File.ReadAllText(Example).Replace("R1-mid 2000 2000 4.17", "R1-mid 2000 2000 0"))
+        Dim main = DalroVo.My.MyProject.Forms.fm0SRHMMainMenu
+        main.Show()
+        Using d As New Dialogs(input)
+            main.menuInput.PerformClick()
+            main.menuCheck.PerformClick()
+            Assert.Contains("XST row 2 (R1-mid): velocity must be above 0" & vbCrLf & "Check done with errors", d.AllText)
+        End Using
+        Assert.False(main.menuRunSedimentCapacity.Enabled)
+        main.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub Projects_SaveAsOpenAndSave()
+        Dim project = Path.ChangeExtension(TempFile(), ".prj")
+        Dim data = Path.ChangeExtension(project, ".dat")
+        Dim main = DalroVo.My.MyProject.Forms.fm0SRHMMainMenu
+        main.Show()
+        Using d As New Dialogs(Example, project, project)
+            main.menuInput.PerformClick()
+            main.menuSaveProjectAs.PerformClick()
+            Assert.Contains("R2-high", File.ReadAllText(data))
+            main.menuOpenProject.PerformClick()
+            Assert.Contains("Input File name:" & Example, d.AllText)
+        End Using
+        File.Delete(data)
+        Assert.True(main.menuSaveProject.Enabled)
+        ' No path is queued: a dialog would be cancelled and nothing written.
+        Using d As New Dialogs()
+            main.menuSaveProject.PerformClick()
+        End Using
+        Assert.Equal(Example, File.ReadAllLines(project)(0))
+        Assert.Contains("R2-high", File.ReadAllText(data))
         main.Hide()
     End Sub
 

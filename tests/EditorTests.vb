@@ -1,0 +1,74 @@
+''' <summary>
+''' The Model Parameters, Flow and Hydrology editors, opened on the README example as the main
+''' window opens them, and used through their menus and grids.
+''' </summary>
+Public Class EditorTests
+
+    Private Shared Sub EditCell(ByVal grid As DataGridView, ByVal row As Integer, ByVal column As Integer, ByVal value As String)
+        grid.CurrentCell = grid.Rows(row).Cells(column)
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = value
+        grid.EndEdit()
+    End Sub
+
+    <Fact>
+    Public Sub ModelParameters_InputFile_ShowsItsTitleAndUnit_AndUndoGoesBack()
+        Dim mp As New cs1ModelParameter With {.Title = "Old title", .iMetric = 0}
+        Dim parameters = TempFile("YTT Sample river reach" & vbLf & "***        METRIC" & vbLf & "YMT 1")
+        Using form As New fm1ModelParameters With {.ModelParameter = mp}
+            form.Show()
+            Using d As New Dialogs(parameters)
+                form.InputModelParameterFileToolStripMenuItem.PerformClick()
+            End Using
+            Assert.Equal("Sample river reach", form.rtbProjectTitle.Text.TrimEnd())
+            Assert.True(form.rbMetric.Checked)
+            Assert.True(form.UndoToolStripMenuItem.Enabled)
+            form.UndoToolStripMenuItem.PerformClick()
+            Assert.Equal("Old title", form.rtbProjectTitle.Text)
+            Assert.True(form.rbEnglish.Checked)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Flow_OpensEditsUndoesAndFinishesWithEverySection()
+        Dim mp As cs1ModelParameter = Nothing, sed As cs2Sediment = Nothing, flow As cs3Flow = Nothing, hyd As cs4Hydrology = Nothing
+        Load(Example, mp, sed, flow, hyd)
+        Using form As New fm3Flow With {.ModelParameter = mp, .Flow = flow}
+            form.Show()
+            ' Five sections, then the grid's empty new row.
+            Assert.Equal(6, form.dgvFlow.RowCount)
+            EditCell(form.dgvFlow, 4, 3, "7.5")
+            Assert.True(form.UndoToolStripMenuItem.Enabled)
+            form.UndoToolStripMenuItem.PerformClick()
+            Assert.Equal(6.43, CDbl(form.dgvFlow.Rows(4).Cells(3).Value))
+            form.btFinish.PerformClick()
+        End Using
+        Assert.Equal(5, flow.nXST)
+        Assert.Equal(6.43, flow.velocity(4))
+    End Sub
+
+    <Fact>
+    Public Sub Hydrology_EditsUndoesSavesAsAndFinishesWithEveryStep()
+        Dim mp As cs1ModelParameter = Nothing, sed As cs2Sediment = Nothing, flow As cs3Flow = Nothing, hyd As cs4Hydrology = Nothing
+        Load(Example, mp, sed, flow, hyd)
+        Dim saved = TempFile()
+        Using form As New fm4Hydrology With {.ModelParameter = mp, .Hydrology = hyd}
+            form.Show()
+            Assert.Equal(7, form.dgvHydrology.RowCount)
+            Assert.False(form.SaveHydrologyToolStripMenuItem.Enabled)
+            EditCell(form.dgvHydrology, 5, 2, "0.3")
+            Assert.True(form.UndoToolStripMenuItem.Enabled)
+            form.UndoToolStripMenuItem.PerformClick()
+            Assert.Equal(0.4, CDbl(form.dgvHydrology.Rows(5).Cells(2).Value))
+            Assert.True(form.SaveHydrologyAsToolStripMenuItem.Enabled)
+            Using d As New Dialogs(saved)
+                form.SaveHydrologyAsToolStripMenuItem.PerformClick()
+            End Using
+            Assert.Equal(6, File.ReadAllLines(saved).Count(Function(l) l.StartsWith("XHY")))
+            form.btFinish.PerformClick()
+        End Using
+        Assert.Equal(6, hyd.nXHY)
+        Assert.Equal(0.4, hyd.Probability(5))
+    End Sub
+
+End Class
