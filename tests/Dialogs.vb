@@ -86,4 +86,14 @@ Friend Module Data
         Flow = New cs3Flow : Hydrology = New cs4Hydrology
         ReadInputFile(fileName, ModelParameter, Sediment, Flow, Hydrology, 0)
     End Sub
+
+    ''' <summary>
+    ''' Types a value into a grid cell as a user does, ending with the grid's CellEndEdit.
+    ''' </summary>
+    Friend Sub EditCell(ByVal grid As DataGridView, ByVal row As Integer, ByVal column As Integer, ByVal value As String)
+        grid.CurrentCell = grid.Rows(row).Cells(column)
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = value
+        grid.EndEdit()
+    End Sub
 End Module

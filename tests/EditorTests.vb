@@ -4,13 +4,6 @@
 ''' </summary>
 Public Class EditorTests
 
-    Private Shared Sub EditCell(ByVal grid As DataGridView, ByVal row As Integer, ByVal column As Integer, ByVal value As String)
-        grid.CurrentCell = grid.Rows(row).Cells(column)
-        grid.BeginEdit(True)
-        grid.EditingControl.Text = value
-        grid.EndEdit()
-    End Sub
-
     <Fact>
     Public Sub ModelParameters_InputFile_ShowsItsTitleAndUnit_AndUndoGoesBack()
         Dim mp As New cs1ModelParameter With {.Title = "Old title", .iMetric = 0}
