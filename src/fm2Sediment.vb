@@ -112,7 +112,7 @@ Public Class fm2Sediment
     ''' Counts the sediment records, loads the lines and reads them with ReadSediment. What was read
     ''' becomes the only history entry; after a failed read the form shows the entry it had.
     ''' </summary>
-    Friend Sub InputSediment(ByVal fileLocation As String)
+    Private Sub InputSediment(ByVal fileLocation As String)
         With SedimentLocal
             .nYSG = 0 : .nBPL = 0 : .nSEQ = 0 : .nSEC = 0
         End With
@@ -155,7 +155,7 @@ Public Class fm2Sediment
     ''' Writes the form's data with WriteSediment and, as in the flow editor, also hands it to
     ''' Sediment.
     ''' </summary>
-    Friend Sub SaveSediment(ByVal fileLocation As String)
+    Private Sub SaveSediment(ByVal fileLocation As String)
         Dim sw As System.IO.StreamWriter
         Call SaveVariables()
         Try
