@@ -156,15 +156,13 @@ Public Class fm1ModelParameters
     Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveModelParametersToolStripMenuItem.Click
         Dim file As System.IO.StreamWriter
 
-        ' Writes ModelParameter, not the snapshot on screen, so edits made since the last Finish
-        ' are not saved.
         If (ModelParameter.FileName <> "") Then
 
             Try
                 file = System.IO.File.CreateText(ModelParameter.FileName)
                 MsgBox("Output File name:" + ModelParameter.FileName)
 
-                Call mdWriteInputFile.WriteModelParameter(file, ModelParameter, PRIN)
+                Call mdWriteInputFile.WriteModelParameter(file, ModelParameterLocal, PRIN)
 
                 file.Close()
 
@@ -187,7 +185,7 @@ Public Class fm1ModelParameters
                 Me.ModelParameter.FileName = SaveFileDialog1.FileName
                 file = System.IO.File.CreateText(Me.ModelParameter.FileName)
                 MsgBox("Output File name:" + Me.ModelParameter.FileName)
-                Call mdWriteInputFile.WriteModelParameter(file, Me.ModelParameter, PRIN)
+                Call mdWriteInputFile.WriteModelParameter(file, ModelParameterLocal, PRIN)
                 file.Close()
 
             Catch Excep As Exception

@@ -114,6 +114,7 @@ Public Class fmPlot
     ''' </summary>
     Private Sub fmPlot_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         psd = New PageSetupDialog
+        psd.Document = PrintDocument1
         Dim i, j, k As Integer
         If Not strbtText1 = "" Then
             btList1.Text = strbtText1

@@ -137,10 +137,9 @@ Module mdWriteInputFile
                 End If
                 With ModelParameter
                     title = .Title
-                    ' Drops the last two characters, which are expected to be a trailing vbCrLf.
-                    ' .Title must be at least two characters long, or Substring throws and the YTT
-                    ' error box appears.
-                    title = title.Substring(0, title.Length - 2)
+                    ' Drops the line end that ReadModelParameter puts after each title line; a title
+                    ' typed on the form or the default one has none.
+                    title = title.TrimEnd(ControlChars.Cr, ControlChars.Lf)
                     ' Prefixes every title line with the record name. Example: "Run A" & vbCrLf &
                     ' "Run B" & vbCrLf becomes "YTT Run A" & vbCrLf & "YTT Run B". The vbCr stays
                     ' before each vbLf, so the prefix lands at the start of the next line.

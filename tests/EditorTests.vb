@@ -5,21 +5,40 @@
 Public Class EditorTests
 
     <Fact>
-    Public Sub ModelParameters_InputFile_ShowsItsTitleAndUnit_AndUndoGoesBack()
+    Public Sub ModelParameters_InputFile_ShowsItsTitleAndUnit_SaveAsWritesThem_AndUndoGoesBack()
         Dim mp As New cs1ModelParameter With {.Title = "Old title", .iMetric = 0}
         Dim parameters = TempFile("YTT Sample river reach" & vbLf & "***        METRIC" & vbLf & "YMT 1")
+        Dim saved = TempFile()
         Using form As New fm1ModelParameters With {.ModelParameter = mp}
             form.Show()
-            Using d As New Dialogs(parameters)
+            Using d As New Dialogs(parameters, saved)
                 form.InputModelParameterFileToolStripMenuItem.PerformClick()
+                form.SaveModelParametersAsToolStripMenuItem.PerformClick()
             End Using
             Assert.Equal("Sample river reach", form.rtbProjectTitle.Text.TrimEnd())
             Assert.True(form.rbMetric.Checked)
+            Dim lines = File.ReadAllLines(saved)
+            Assert.Equal("YTT Sample river reach", lines(0))
+            Assert.Equal("YMT" & "1".PadLeft(15), lines.Last())
             Assert.True(form.UndoToolStripMenuItem.Enabled)
             form.UndoToolStripMenuItem.PerformClick()
             Assert.Equal("Old title", form.rtbProjectTitle.Text)
             Assert.True(form.rbEnglish.Checked)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ModelParameters_TypedTitle_ReachesExportWhole()
+        Dim mp As cs1ModelParameter = Nothing, sed As cs2Sediment = Nothing, flow As cs3Flow = Nothing, hyd As cs4Hydrology = Nothing
+        Load(Example, mp, sed, flow, hyd)
+        Using form As New fm1ModelParameters With {.ModelParameter = mp}
+            form.Show()
+            form.rtbProjectTitle.Text = "Creek edited title"
+            form.btFinish.PerformClick()
+        End Using
+        Dim written = TempFile()
+        WriteInputFile(written, mp, sed, flow, hyd, 0)
+        Assert.Contains("YTT Creek edited title", File.ReadAllLines(written))
     End Sub
 
     <Fact>

@@ -36,19 +36,23 @@ Public Class InputFileTests
     End Sub
 
     <Fact>
-    Public Sub Export_WritesAFileThatImportsBackToTheSameData()
-        Dim mp As cs1ModelParameter = Nothing, sed As cs2Sediment = Nothing, flow As cs3Flow = Nothing, hyd As cs4Hydrology = Nothing
-        Load(Example, mp, sed, flow, hyd)
-        Dim written = TempFile()
-        WriteInputFile(written, mp, sed, flow, hyd, 0)
+    Public Sub Export_WritesAFileThatImportsBackToTheSameData_WithOneOrTwoTitleLines()
+        Dim twoLines = TempFile(File.ReadAllText(Example).Replace("YTT Sample river reach", "YTT Sample river" & vbLf & "YTT second line"))
+        Assert.Contains("YTT second line", File.ReadAllLines(twoLines))
+        For Each given In {Example, twoLines}
+            Dim mp As cs1ModelParameter = Nothing, sed As cs2Sediment = Nothing, flow As cs3Flow = Nothing, hyd As cs4Hydrology = Nothing
+            Load(given, mp, sed, flow, hyd)
+            Dim written = TempFile()
+            WriteInputFile(written, mp, sed, flow, hyd, 0)
 
-        Dim mp2 As cs1ModelParameter = Nothing, sed2 As cs2Sediment = Nothing, flow2 As cs3Flow = Nothing, hyd2 As cs4Hydrology = Nothing
-        Load(written, mp2, sed2, flow2, hyd2)
-        Assert.Equal(mp.Title, mp2.Title)
-        Assert.Equal(mp.iMetric, mp2.iMetric)
-        Assert.True(cs2Sediment.Equal(sed, sed2))
-        Assert.True(cs3Flow.Equal(flow, flow2))
-        Assert.True(cs4Hydrology.Equal(hyd, hyd2))
+            Dim mp2 As cs1ModelParameter = Nothing, sed2 As cs2Sediment = Nothing, flow2 As cs3Flow = Nothing, hyd2 As cs4Hydrology = Nothing
+            Load(written, mp2, sed2, flow2, hyd2)
+            Assert.Equal(mp.Title, mp2.Title)
+            Assert.Equal(mp.iMetric, mp2.iMetric)
+            Assert.True(cs2Sediment.Equal(sed, sed2))
+            Assert.True(cs3Flow.Equal(flow, flow2))
+            Assert.True(cs4Hydrology.Equal(hyd, hyd2))
+        Next
     End Sub
 
 End Class
