@@ -38,7 +38,7 @@ Module Functions_mod
         'CHECK FOR ERROR
         If (ppd > 1.0) Then
             ' A ppd above 1.0 can never be met by the cumulative sum. The message is shown and a
-            ' result is still returned, with z = 0.5 on the first size range.
+            ' result is still returned, with z = 0.5 on the last size range.
             MsgBox("Error in diam: improper representative diameter")
             j = nf - 1   'not defined
             z = 0.5
@@ -46,6 +46,9 @@ Module Functions_mod
             'LOOP OVER THE SIZE FRACTIONS
             'TO FIND THE RANGE CONTAINING ppd
 
+            ' When round-off keeps the sum just below ppd, the upper limit of the last range is
+            ' returned (z = 0).
+            j = nf - 1
             For i = 0 To nf - 1
                 ppsum = ppsum + pp(i)
                 If (ppsum >= ppd) Then
@@ -70,7 +73,7 @@ Module Functions_mod
 
         End If
 
-        dtemp = z * Math.Log(drl(i)) + (1.0 - z) * Math.Log(dru(i))
+        dtemp = z * Math.Log(drl(j)) + (1.0 - z) * Math.Log(dru(j))
         diam = Math.Exp(dtemp)
         Exit Function   'return
 
@@ -132,12 +135,13 @@ Module Functions_mod
             temp = 0.0
 
             For i = 0 To nf - 1
-                ' 0.69314718056 is ln 2, so each term is log2(d/dmean) squared, weighted by p. No
-                ' square root is taken. Example: d = 2*dmean with p = 1 gives 1.
+                ' 0.69314718056 is ln 2, so each term is log2(d/dmean) squared, weighted by p; the
+                ' square root below gives the deviation in log2 units. Example: half at dmean/4 and
+                ' half at 4*dmean gives 2.
                 temp = temp + (Math.Log(d(i) / dmean) / 0.69314718056) ^ 2 * p(i)
             Next i
 
-            find_sig_g = temp
+            find_sig_g = Math.Sqrt(temp)
 
         Catch ex As Exception
             find_sig_g = 0.0
@@ -216,7 +220,7 @@ Module Functions_mod
         'On INPUT:
         'nf = number of size fractions
         'x()     = sediment sizes (mm)
-        'd()     = equivalent sediment diameter (mm)
+        'd()     = equivalent sediment diameter (m or ft, the units of gg)
         'temperature = temperature in degrees F or C
         'metric  = true, if dimensions are MKS
         '          false, if dimensions are FPS
@@ -430,8 +434,9 @@ Module Functions_mod
         End If
 
         ' Column 0 holds diameters in ascending order. The downward search stops at the last row
-        ' whose diameter does not exceed xx.
-        For i1 = 13 To 0 Step -1
+        ' whose diameter does not exceed xx, below the top row so that row i1 + 1 exists; 10 mm
+        ' then takes row 13 with alpha = 1.
+        For i1 = 12 To 0 Step -1
             If (xx >= a(i1, 0)) Then Exit For
         Next i1
 
@@ -497,9 +502,8 @@ Module Functions_mod
 
     Public Function replaceWhitespace(ByVal _string As String) As String
 
-        ' Nothing, an empty string and a single space all return vbNullString before Trim is
-        ' reached.
-        If (_string = vbNullString Or _string = " ") Then
+        ' Nothing, an empty string and white space alone all return vbNullString.
+        If (_string = vbNullString OrElse _string.Trim() = "") Then
             replaceWhitespace = vbNullString
             Exit Function
         End If
@@ -642,7 +646,8 @@ Module Functions_mod
         Else
             ' Val reads only a leading number, so text gives 0, which is rejected. An empty reply,
             ' including Cancel, leaves the grid untouched.
-            RowNumberInteger = CInt(Val(RowNumber))
+            ' Numbers outside the range are held to just outside it, so CInt cannot overflow.
+            RowNumberInteger = CInt(Math.Max(0, Math.Min(Val(RowNumber), 10000001)))
             If (RowNumberInteger = dataGridView1.RowCount Or RowNumberInteger < 1 Or RowNumberInteger > 10000000) Then
                 'keep the current row count
             Else

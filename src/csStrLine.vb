@@ -8,12 +8,12 @@ Public Class csStrLine
         Dim delimiteChar() As Char = {" ", ",", vbTab}
         Dim intPos As Int16
         Dim intLength As Int16
-        ' The comment part keeps the "!" and everything after it, while the data part stops one
-        ' character short of the "!", so that character is dropped as well.
+        ' The comment part keeps the "!" and everything after it, and the data part is everything
+        ' before it.
         intPos = Line.IndexOf("!")
         If intPos >= 0 Then
             intLength = Line.Length - intPos
-            strText = Line.Substring(0, intPos - 1)
+            strText = Line.Substring(0, intPos)
             strCommend = Line.Substring(intPos, intLength)
         Else
             strText = Line
@@ -26,8 +26,8 @@ Public Class csStrLine
         ' Size is the number of split elements, not the 101 slots declared above, since the Split
         ' result replaces that array.
         intSize = strDataArr.Length
-        ' Get the name of Data processing
-        strText = strText.Substring(3).Trim()
+        ' Get the name of Data processing; a data part shorter than the record name leaves it empty
+        strText = Mid(strText, 4).Trim()
     End Sub
 
 #Region "Methods of class"

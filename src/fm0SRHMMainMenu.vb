@@ -48,12 +48,13 @@ Public Class fm0SRHMMainMenu
 
     Private Sub menuNewProject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuNewProject.Click
         ' Only the input objects are replaced. Result, the file names and the run and export menus
-        ' keep their previous state.
+        ' keep their previous state; Plot closes, as it would draw the new flow data.
         ModelParameter = New cs1ModelParameter
         Sediment = New cs2Sediment
         Flow = New cs3Flow
         Hydrology = New cs4Hydrology
         menuSaveProject.Enabled = False
+        miPlot.Enabled = False
 
     End Sub
 
@@ -92,6 +93,8 @@ Public Class fm0SRHMMainMenu
                 ' Swaps the last three characters for "dat", so "river.prj" becomes "river.dat".
                 ' This relies on a three-letter extension.
                 OutputFileName = ProjectFileName.Substring(0, ProjectFileName.Length - 3) + "dat"
+                ' The data written beside the project is the input file that the project records.
+                InputFileName = OutputFileName
 
                 FileOpen(1, ProjectFileName, OpenMode.Output)
                 PrintLine(1, InputFileName)
@@ -114,6 +117,7 @@ Public Class fm0SRHMMainMenu
         ' Saves like Save Project As, to the project file already named.
         Try
             OutputFileName = ProjectFileName.Substring(0, ProjectFileName.Length - 3) + "dat"
+            InputFileName = OutputFileName
             FileOpen(1, ProjectFileName, OpenMode.Output)
             PrintLine(1, InputFileName)
             WriteInputFile(OutputFileName, ModelParameter, Sediment, Flow, Hydrology, PRIN)
@@ -147,8 +151,8 @@ Public Class fm0SRHMMainMenu
                 ' reading stops on an error.
                 FileClose(1)
 
-                ' Each import disables running and exporting, so results from earlier data can't
-                ' be exported. Check must pass again before Run opens.
+                ' Each import disables running, exporting and plotting, so results from earlier
+                ' data can't be exported or plotted. Check must pass again before Run opens.
                 menuCheck.Enabled = True
 
                 menuRunSedimentCapacity.Enabled = False
@@ -159,6 +163,7 @@ Public Class fm0SRHMMainMenu
                 menuExportResults.Enabled = False
                 menuExportCapacityTecplot.Enabled = False
                 MenuExportAnnualLoadTecplot.Enabled = False
+                miPlot.Enabled = False
 
             End Try
 
@@ -200,6 +205,7 @@ Public Class fm0SRHMMainMenu
                             Throw New System.Exception("No results are calculated")
                         Catch exc As System.Exception
                             MessageBox.Show(exc.Message)
+                            Exit Sub
                         End Try
                     End If
 
@@ -240,6 +246,7 @@ Public Class fm0SRHMMainMenu
                             Throw New System.Exception("No results are calculated")
                         Catch exc As System.Exception
                             MessageBox.Show(exc.Message)
+                            Exit Sub
                         End Try
                     End If
 
@@ -277,6 +284,7 @@ Public Class fm0SRHMMainMenu
                             Throw New System.Exception("No results are calculated")
                         Catch exc As System.Exception
                             MessageBox.Show(exc.Message)
+                            Exit Sub
                         End Try
                     End If
 
@@ -374,6 +382,8 @@ Public Class fm0SRHMMainMenu
             checkInputData(ModelParameter, Sediment, Flow, Hydrology, error_msg, PRIN)
         Catch exc As System.Exception
             MsgBox("Error: Check input data.")
+            ' A check that stops part way is not a clean check.
+            error_msg &= exc.Message & vbCrLf
             Throw exc
         Finally
 
@@ -402,36 +412,33 @@ Public Class fm0SRHMMainMenu
 
             MsgBox("Error: Calculate sediment capaicty.")
 
-            ' Throw exc restarts the stack trace at this line. The Finally block below still runs
-            ' before the exception leaves the handler.
+            ' Throw exc restarts the stack trace at this line, and nothing below runs.
             Throw exc
 
+        End Try
+
+        ' Incipient motion and the menus follow only a capacity run that finished.
+        Try
+            IncipientMotion(ModelParameter, Sediment, Flow, Result, PRIN)
+
+            IncipientMotionD50(ModelParameter, Sediment, Flow, Result, PRIN)
+
+            menuExportResults.Enabled = True
+            menuExportCapacityTecplot.Enabled = True
+
+
+            miPlot.Enabled = True
+
+            ' Hydrology needs the capacity results in Result, so it opens only after this run.
+            MenuRunHydrology.Enabled = True
+
+            MsgBox("Calculation of incipient motion successfully.")
+
+        Catch exc As System.Exception
+            MsgBox("Error: Calculate incipient motion.")
+            Throw exc
         Finally
 
-            ' Incipient motion sits in Finally, so it also runs when the capacity step throws. An
-            ' error thrown here replaces the capacity error.
-            Try
-                IncipientMotion(ModelParameter, Sediment, Flow, Result, PRIN)
-
-                IncipientMotionD50(ModelParameter, Sediment, Flow, Result, PRIN)
-
-                menuExportResults.Enabled = True
-                menuExportCapacityTecplot.Enabled = True
-
-
-                miPlot.Enabled = True
-
-                ' Hydrology needs the capacity results in Result, so it opens only after this run.
-                MenuRunHydrology.Enabled = True
-
-                MsgBox("Calculation of incipient motion successfully.")
-
-            Catch exc As System.Exception
-                MsgBox("Error: Calculate incipient motion.")
-                Throw exc
-            Finally
-
-            End Try
         End Try
 
     End Sub
@@ -534,15 +541,14 @@ Public Class fm0SRHMMainMenu
                 For i = 0 To D1 - 1
 
                     ' Coefficients are spaced evenly from Min to Max. For example, Min 0.5, Max
-                    ' 1.5 and D1 = 3 give 0.50, 1.00 and 1.50. With D1 = 1 the division is 0/0,
-                    ' and the label reads "coef1=NaN".
-                    coef = .coefUsed.coef1Min + (.coefUsed.coef1Max - .coefUsed.coef1Min) * i / (D1 - 1)
+                    ' 1.5 and D1 = 3 give 0.50, 1.00 and 1.50. With D1 = 1 the label shows Min.
+                    coef = .coefUsed.coef1Min + (.coefUsed.coef1Max - .coefUsed.coef1Min) * i / Math.Max(D1 - 1, 1)
                     list2(i) = "coef1=" + String.Format("{0:F2}", coef)
                 Next
 
                 For j = 0 To D2 - 1
 
-                    coef = .coefUsed.coef2Min + (.coefUsed.coef2Max - .coefUsed.coef2Min) * j / (D2 - 1)
+                    coef = .coefUsed.coef2Min + (.coefUsed.coef2Max - .coefUsed.coef2Min) * j / Math.Max(D2 - 1, 1)
                     list3(j) = "coef2=" + String.Format("{0:F2}", coef)
                 Next
 

@@ -170,7 +170,7 @@ Public Class fm1ModelParameters
             Catch Excep As Exception
                 MsgBox("error opening file.")
             Finally
-
+                If file IsNot Nothing Then file.Close()
             End Try
         End If
     End Sub
@@ -191,6 +191,7 @@ Public Class fm1ModelParameters
             Catch Excep As Exception
                 MsgBox("error opening file.")
             Finally
+                If file IsNot Nothing Then file.Close()
                 ' Runs in Finally, so Save is enabled even when writing failed.
                 SaveModelParametersToolStripMenuItem.Enabled = True
             End Try

@@ -186,6 +186,7 @@ Public Class fm2Sediment
             .menuExportResults.Enabled = False
             .menuExportCapacityTecplot.Enabled = False
             .MenuExportAnnualLoadTecplot.Enabled = False
+            .miPlot.Enabled = False
         End With
     End Sub
 

@@ -76,6 +76,10 @@ Public Class fm3Flow
                 Me.dgvFlow.Rows(i).Cells(10).Value = .coef2(i)
                 Me.dgvFlow.Rows(i).Cells(11).Value = .indexRiverReach(i)
             Next
+            ' Rows past the data, before the new row, are blanked so that none keeps earlier values.
+            For i = .nXST To Me.dgvFlow.RowCount - 2
+                Me.dgvFlow.Rows(i).SetValues(New Object(Me.dgvFlow.ColumnCount - 1) {})
+            Next
         End With
         With Me.dgvFlow
             .RowHeadersWidth = 100
@@ -129,10 +133,6 @@ Public Class fm3Flow
         Dim line() As String
         Dim InputLine As String
 
-        With Me.FlowLocal
-            ' nXST is reset before the dialog is shown, so it is already 0 if the user cancels.
-            .nXST = 0
-        End With
         Me.OpenFileDialog1.Filter = "Flow files (*.DAT)|*.dat"
         fileLocation = ""
         If (Me.OpenFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK) Then
@@ -148,12 +148,16 @@ Public Class fm3Flow
         Else
             Exit Sub
         End If
+        With Me.FlowLocal
+            ' nXST is reset only once the file is open, so a cancelled or failed open keeps it.
+            .nXST = 0
+        End With
 
         'get number of lines
         Do Until (EOF(1))                         'read all the input
             InputLine = LineInput(1)
             i += 1
-            If InputLine.Substring(0, 1) = " " Or InputLine.Substring(0, 1) = vbTab Then
+            If InputLine.StartsWith(" ") Or InputLine.StartsWith(vbTab) Then
                 MsgBox("Error in reading input file at line: " & i)
                 MsgBox("Empty line.")
             End If
@@ -161,7 +165,7 @@ Public Class fm3Flow
             With Me.FlowLocal
                 ' The first pass only counts lines and XST records. The file is then reopened so
                 ' that ReadFlow receives every line in one array.
-                If InputLine.Substring(0, 3) = "XST" Then .nXST += 1
+                If InputLine.StartsWith("XST") Then .nXST += 1
             End With
         Loop
         'close the input file
@@ -182,6 +186,10 @@ Public Class fm3Flow
             Call ReadFlow(RowCount, line, FlowLocal, PRIN)
         Catch ex As Exception
             MsgBox("error opening file.")
+            ' The history keeps what it held, and the form shows its current entry again.
+            Call updatefm2Flow()
+            Call updatedgvFlow()
+            Exit Sub
         Finally
             'close the input file
             FileClose(1)
@@ -263,6 +271,7 @@ Public Class fm3Flow
             .menuExportResults.Enabled = False
             .menuExportCapacityTecplot.Enabled = False
             .MenuExportAnnualLoadTecplot.Enabled = False
+            .miPlot.Enabled = False
         End With
     End Sub
     ''' <summary>

@@ -46,6 +46,10 @@ Public Class fm4Hydrology
             dgv.Rows(i).Cells(2).Value = dgiHydrology.Probability(i)
             dgv.Rows(i).Cells(3).Value = dgiHydrology.indexRiverReach(i)
         Next
+        ' Rows past the data, before the new row, are blanked so that none keeps earlier values.
+        For i = dgiHydrology.nXHY To dgv.RowCount - 2
+            dgv.Rows(i).SetValues(New Object(dgv.ColumnCount - 1) {})
+        Next
 
 
         With dgv
@@ -76,8 +80,6 @@ Public Class fm4Hydrology
         Dim i As Integer = 0
         Dim line As String
 
-        HydrologyLocal.nXHY = 0
-
         OpenFileDialog1.Filter = "Hydrology files (*.DAT)|*.dat"
         Dim CFilename As String = ""
         If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -93,7 +95,8 @@ Public Class fm4Hydrology
         Else
             Exit Sub
         End If
-
+        ' Reset only once the file is open, so a cancelled or failed open keeps the data.
+        HydrologyLocal.nXHY = 0
 
         'counts the number of XHY lines in input file
         While Not EOF(1)
@@ -101,11 +104,11 @@ Public Class fm4Hydrology
             j = j + 1
             ' Lines starting with a space or tab are reported, but they are still counted and
             ' read.
-            If line.Substring(0, 1) = " " Or line.Substring(0, 1) = vbTab Then
+            If line.StartsWith(" ") Or line.StartsWith(vbTab) Then
                 MsgBox("Error in reading input file at line: " & j)
                 MsgBox("Empty line.")
             End If
-            If line.Substring(0, 3) = "XHY" Then
+            If line.StartsWith("XHY") Then
                 HydrologyLocal.nXHY = HydrologyLocal.nXHY + 1
             End If
 
@@ -126,6 +129,10 @@ Public Class fm4Hydrology
             Call ReadHydrology(k, up, HydrologyLocal, PRIN)
         Catch ex As Exception
             MsgBox("error opening file.")
+            ' The history keeps what it held, and the form shows its current entry again.
+            updatefm2Hydrology()
+            updatedgvHydrology()
+            Exit Sub
         Finally
             FileClose(1)
         End Try

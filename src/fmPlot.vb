@@ -795,18 +795,20 @@ Public Class fmPlot
         BitBlt(hdcto, 0, -100 + 10, Me.ClientRectangle.Width, Me.ClientRectangle.Height, hdcFrom, 0, 0, 13369376)
         formGraphics.ReleaseHdc(hdcFrom)
         captureGraphics.ReleaseHdc(hdcto)
+        formGraphics.Dispose()
+        captureGraphics.Dispose()
         Return captureBitmap
     End Function
 
     ''' <summary>
     ''' Draws the bitmap captured before printing at the top-left margin, unscaled, on a single
-    ''' page. img must be set before Print is called, as both print menu items do.
+    ''' page. img must be set before Print is called, as both print menu items do. The document
+    ''' stays the same, so one shown in Print Preview keeps this handler when printed from there.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim leftMargin As Integer = e.MarginBounds.X
         Dim topMargin As Integer = e.MarginBounds.Y
 
-        Me.PrintDocument1 = New PrintDocument
         Me.PrintDocument1.DefaultPageSettings = Me.psd.PageSettings
         Me.PrintDocument1.PrinterSettings = Me.psd.PrinterSettings
 
@@ -816,10 +818,14 @@ Public Class fmPlot
 
     Private Sub PrintPreviewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewToolStripMenuItem.Click
         Dim printDialog1 As New PrintPreviewDialog()
+        ' Mono's preview leaves its own controller on the document; Print needs the one it had.
+        Dim controller As PrintController = Me.PrintDocument1.PrintController
         Me.img = Me.CaptureForm1
 
         printDialog1.Document = Me.PrintDocument1
-        If (printDialog1.ShowDialog() = DialogResult.OK) Then
+        Dim previewed As DialogResult = printDialog1.ShowDialog()
+        Me.PrintDocument1.PrintController = controller
+        If (previewed = DialogResult.OK) Then
             Me.PrintDocument1.Print()
         Else
             Exit Sub
@@ -857,8 +863,8 @@ Public Class fmPlot
         Me.SaveFileDialog1.Filter = "All Image Formats(*.gif,*.bmp,*.jpg,*.wmf)|*.gif|Graphic Interchange Format(*.GIF)|*.gif|Windows Bitmap(*.BMP)|*.bmp|JPEG File Interchange Format (*.jpg,*.jpeg)|*.jpg"
         Dim FileName As String
         Dim img As Bitmap = Me.CaptureForm1
-        Me.SaveFileDialog1.ShowDialog()
-        FileName = Me.SaveFileDialog1.FileName
+        ' A cancelled dialog keeps its last file name, so only OK names the file.
+        If Me.SaveFileDialog1.ShowDialog() = DialogResult.OK Then FileName = Me.SaveFileDialog1.FileName Else FileName = ""
         If Not FileName = "" Then
             Dim strExt As String
             strExt = FileName.Substring(FileName.LastIndexOf("."), FileName.Length - FileName.LastIndexOf("."))
@@ -878,6 +884,7 @@ Public Class fmPlot
             img.Save(FileName, iFormat)
 
         End If
+        img.Dispose()
     End Sub
 
     ''' <summary>

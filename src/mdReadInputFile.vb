@@ -377,9 +377,8 @@ Module mdReadInputFile
             ' and more than one raises an error.
             If nsec = 1 Then
                 If PRIN >= 2 Then MsgBox("before " & RecordName)
-                ' The coefficients are read only when exactly one equation is selected, because
-                ' they are tied to iseq.
-                If nseq = 1 Then
+                ' The record is read whatever the number of equations; Check All Data reports a
+                ' sensitivity analysis with other than one equation.
                     With Sediment
                         .SensitivityAnalysis = True
                         Read1Record(iTemp, LinenoRead, RecordName, Lineoftext, commit, ssed, StrDataArr, PRIN)
@@ -418,24 +417,26 @@ Module mdReadInputFile
 
                         ' Only equations 11 to 26 take coefficients. Each group (11 to 15, 16 to
                         ' 20, 21 to 25, and 26) is paired with its own coefficient set. Any other
-                        ' equation raises an error.
-                        Select Case iseq
-                            Case 11, 12, 13, 14, 15
-                                cs2Sediment.coef.Copy(.coefUsed, .coefParker)
-                            Case 16, 17, 18, 19, 20
-                                cs2Sediment.coef.Copy(.coefUsed, .coefWilcock)
-                            Case 21, 22, 23, 24, 25
-                                cs2Sediment.coef.Copy(.coefUsed, .coefGaeuman)
-                            Case 26
-                                cs2Sediment.coef.Copy(.coefUsed, .coefWu)
-                            Case Else
-                                MessageBox.Show("Error in reading Sediment with Equation" & _
-                                      cs2Sediment.isedToSsed(iseq) & _
-                                      " no parameter is needed in record " & RecordName)
-                                Throw New Exception("Wrong Sediment Transport Equations")
-                        End Select
+                        ' equation raises an error. The coefficients are copied only when exactly
+                        ' one equation is selected, because they are tied to iseq.
+                        If nseq = 1 Then
+                            Select Case iseq
+                                Case 11, 12, 13, 14, 15
+                                    cs2Sediment.coef.Copy(.coefUsed, .coefParker)
+                                Case 16, 17, 18, 19, 20
+                                    cs2Sediment.coef.Copy(.coefUsed, .coefWilcock)
+                                Case 21, 22, 23, 24, 25
+                                    cs2Sediment.coef.Copy(.coefUsed, .coefGaeuman)
+                                Case 26
+                                    cs2Sediment.coef.Copy(.coefUsed, .coefWu)
+                                Case Else
+                                    MessageBox.Show("Error in reading Sediment with Equation" & _
+                                          cs2Sediment.isedToSsed(iseq) & _
+                                          " no parameter is needed in record " & RecordName)
+                                    Throw New Exception("Wrong Sediment Transport Equations")
+                            End Select
+                        End If
                     End With
-                End If
                 If PRIN >= 2 Then MsgBox("after record " & RecordName)
             ElseIf nsec < 1 Then
                 With Sediment
@@ -622,10 +623,11 @@ Module mdReadInputFile
 
 #Region "Private Functions"
     ''' <summary>
-    ''' A line is a comment when its first three characters are "***".
+    ''' A line is a comment when its first three characters are "***". A line shorter than three
+    ''' characters holds no record and is skipped the same way.
     ''' </summary>
     Private Function IsCommend(ByVal Lineoftext As String) As Boolean
-        If Lineoftext.Substring(0, 3) <> "***" Then
+        If Lineoftext.Length >= 3 AndAlso Lineoftext.Substring(0, 3) <> "***" Then
             Return False
         Else
             Return True
@@ -790,6 +792,7 @@ Module mdReadInputFile
                     Math.DivRem(nnn, 2, nrowdummy)
                     If nrowdummy <> 0 Then
                         MsgBox("Error in ReadSediment: wrong variable number in Record " & RecordName.Substring(0, 2) & "2")
+                        Err.Raise(70)
                         Exit Sub
                     End If
 

@@ -66,6 +66,7 @@ Module mdWriteInputFile
             WriteModelParameter(owrite, ModelParameter, PRIN)
         Catch ex As Exception
             MsgBox("Error: writing model parameter")
+            owrite.Close()
             Throw ex
         End Try
         '---------------------------------------------------------------------
@@ -75,6 +76,7 @@ Module mdWriteInputFile
             WriteSediment(owrite, Sediment, PRIN)
         Catch ex As Exception
             MsgBox("Error: writing sediment data")
+            owrite.Close()
             Throw ex
         End Try
         '---------------------------------------------------------------------
@@ -84,6 +86,7 @@ Module mdWriteInputFile
             WriteFlow(owrite, Flow, PRIN)
         Catch ex As Exception
             MsgBox("Error: writing sediment data")
+            owrite.Close()
             Throw ex
         End Try
         '---------------------------------------------------------------------
@@ -915,9 +918,8 @@ Module mdWriteInputFile
         Dim nX_SST, nYSG As Integer
         Dim ired, ised, isedType, i, j As Integer
         Dim owrite As System.IO.StreamWriter
-        ' Heading1 holds 27 cases (indices 0 to 26). A NoCase above 27 fails with an index error
-        ' while the text is built.
-        Dim str, Heading1(26) As String
+        ' Heading1 holds one text block per case; it is sized once NoCase is known.
+        Dim str, Heading1() As String
         '-------------------------------------------------------------------------------
         '   State Start of the procedure
         '-------------------------------------------------------------------------------
@@ -1052,6 +1054,7 @@ Module mdWriteInputFile
         ' The VARIABLES line gets no line end here; WriteLine(title) supplies it. Nothing may be
         ' added to title after the loop above.
         ired = result.NoCase
+        ReDim Heading1(ired - 1)
         '-------------------------------------------------------------------------------
         '   Step1:
         '   It writes out a zone for each sediment equation into Heading1
@@ -1202,9 +1205,9 @@ Module mdWriteInputFile
         '-------------------------------------------------------------------------------
         '   Preparing heading information
         '-------------------------------------------------------------------------------
-        ReDim Heading1(26)
-        ReDim Heading2(26)
-        ReDim Heading3(26)
+        ReDim Heading1(result.NoCase - 1)
+        ReDim Heading2(result.NoCase - 1)
+        ReDim Heading3(result.NoCase - 1)
         With flow
             ired = result.NoCase
             For ised = 0 To ired - 1
@@ -1240,7 +1243,7 @@ Module mdWriteInputFile
                 With result
                     Heading2(ised) = Heading2(ised) & "#-".PadRight(6)
                     Heading2(ised) = Heading2(ised) & "tons/yr".PadLeft(15)
-                    For i = 0 To nYSG
+                    For i = 0 To nYSG - 1
                         Heading2(ised) = Heading2(ised) & "tons/yr".PadLeft(15)
                     Next
                     Heading2(ised) = Heading2(ised) & vbCrLf
@@ -1301,7 +1304,7 @@ Module mdWriteInputFile
                     With result
                         Heading3(ised) = Heading3(ised) & "#-".PadRight(6)
                         Heading3(ised) = Heading3(ised) & "tons/yr".PadLeft(15)
-                        For j = 0 To nYSG
+                        For j = 0 To nYSG - 1
                             Heading3(ised) = Heading3(ised) & "tons/yr".PadLeft(15)
                         Next
                         Heading3(ised) = Heading3(ised) & vbCrLf
@@ -1338,6 +1341,7 @@ Module mdWriteInputFile
         Catch ex As Exception
             MsgBox(FileName)
             MsgBox("error opening output file for writing:" + FileName)
+            Throw ex
         Finally
         End Try
         '-------------------------------------------------------------------------------

@@ -73,9 +73,10 @@ Module transport_capacity_mod
             ' 1.486 is the Manning factor for US units; metric uses 1.0.
             CM = 1.486
             GRAV = 32.174
-            CLAY_LIMIT = 1.528E-05
-            SILT_LIMIT = 0.00023875
-            SAND_LIMIT = 0.00764
+            ' The metric limits in ft, at 3.28 ft per m as for dms below.
+            CLAY_LIMIT = 1.312E-05
+            SILT_LIMIT = 0.000205
+            SAND_LIMIT = 0.00656
         End If
         ' WATER_WEIGHT is formed from WATER_DENSITY after this call, so the call must come before
         ' it and before any formula routine.
@@ -102,7 +103,7 @@ Module transport_capacity_mod
                 Case "WILCOCK", "WILCOCKT", "WILCOCK1", "WILCOCK2", "WILCOCK3"
                     If Math.Abs(eq_coef(0)) <= TINY Then eq_coef(0) = 0.021
                     If Math.Abs(eq_coef(1)) <= TINY Then eq_coef(1) = 0.33
-                Case "GAEUMAN", "GAEUMANT", "GAEUMANS", "GAEUMAN1", "GAEUMAN2"
+                Case "GAEUMAN", "GAEUMANT", "GAEUMAN1", "GAEUMAN2", "GAEUMAN3"
                     If Math.Abs(eq_coef(0)) <= TINY Then eq_coef(0) = 0.03
                     If Math.Abs(eq_coef(1)) <= TINY Then eq_coef(1) = 0.3
                 Case "WU"
@@ -137,6 +138,9 @@ Module transport_capacity_mod
             Case "ENGELUND"
                 Call enghans(nf, pp, dru, drl, dms, eff_size, fv, q, hr, v, a, w, f_riffle, metric, cti)
             Case "LAURSEN", "LAURSENM"
+                ' Laursen's critical Shields parameter for the coarse grains; ee stays 0, so no
+                ' hiding factor is applied.
+                tr50 = 0.039
                 Call laursen(sed, nf, pp, dru, drl, dms, eff_size, fv, hr, v, _
                                sf, slope, tr50, ee, vis, metric, cti)
             Case "ACKERS", "ACKERSR"
@@ -1477,7 +1481,7 @@ Module transport_capacity_mod
         x1 = x + fpf
         x1 = (x + HALF) * Math.Log(x1) - x1
         ser = ZERO
-        For i = 1 To 5
+        For i = 0 To 5
             ser += cof(i) / xx(i)
         Next i
 

@@ -60,6 +60,58 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub Flow_LoadKeepsTheTableWhenCancelled_ReadsBlankLines_AndTakesABlankDescription()
+        Dim mp As cs1ModelParameter = Nothing, sed As cs2Sediment = Nothing, flow As cs3Flow = Nothing, hyd As cs4Hydrology = Nothing
+        Load(Example, mp, sed, flow, hyd)
+        Dim sections = File.ReadAllLines(Example).Where(Function(l) l.StartsWith("XST")).Take(2)
+        Using form As New fm3Flow With {.ModelParameter = mp, .Flow = flow}
+            form.Show()
+            Using d As New Dialogs()
+                form.InputBCFromFileToolStripMenuItem.PerformClick()
+            End Using
+            Assert.Equal(5, form.FlowLocal.nXST)
+            Using d As New Dialogs(TempFile(String.Join(vbLf & vbLf, sections)))
+                form.InputBCFromFileToolStripMenuItem.PerformClick()
+            End Using
+            Assert.Equal(2, form.FlowLocal.nXST)
+            Assert.Equal(3, form.dgvFlow.RowCount)
+            EditCell(form.dgvFlow, 1, 0, "   ")
+            Assert.Null(form.FlowLocal.description(1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Hydrology_LoadKeepsTheTableWhenCancelledOrFailing_ReadsBlankLines_AndClearsOldRows()
+        Dim mp As cs1ModelParameter = Nothing, sed As cs2Sediment = Nothing, flow As cs3Flow = Nothing, hyd As cs4Hydrology = Nothing
+        Load(Example, mp, sed, flow, hyd)
+        Using form As New fm4Hydrology With {.ModelParameter = mp, .Hydrology = hyd}
+            form.Show()
+            ' Cancelled, then a step with a value missing: the table stays as it was.
+            Using d As New Dialogs()
+                form.InputHydrologyFromFileToolStripMenuItem.PerformClick()
+            End Using
+            Assert.Equal(6, form.HydrologyLocal.nXHY)
+            Using d As New Dialogs(TempFile("XHY low 300 0.5 1" & vbLf & "XHY mid 1500 0.3"))
+                form.InputHydrologyFromFileToolStripMenuItem.PerformClick()
+                Assert.Contains("error opening file.", d.AllText)
+            End Using
+            Assert.Equal(6, form.HydrologyLocal.nXHY)
+            Assert.Equal(7, form.dgvHydrology.RowCount)
+
+            Using d As New Dialogs(TempFile("XHY a 100 0.5 1" & vbLf & vbLf & "XHY b 200 0.5 1"))
+                form.InputHydrologyFromFileToolStripMenuItem.PerformClick()
+            End Using
+            Assert.Equal(2, form.HydrologyLocal.nXHY)
+            ' A file with no step leaves no row of the steps shown before.
+            Using d As New Dialogs(TempFile("*** no steps"))
+                form.InputHydrologyFromFileToolStripMenuItem.PerformClick()
+            End Using
+            form.btFinish.PerformClick()
+        End Using
+        Assert.Equal(0, hyd.nXHY)
+    End Sub
+
+    <Fact>
     Public Sub Hydrology_EditsUndoesSavesAsAndFinishesWithEveryStep()
         Dim mp As cs1ModelParameter = Nothing, sed As cs2Sediment = Nothing, flow As cs3Flow = Nothing, hyd As cs4Hydrology = Nothing
         Load(Example, mp, sed, flow, hyd)

@@ -20,6 +20,33 @@ Public Class InputFileTests
     End Sub
 
     <Fact>
+    Public Sub Import_SkipsBlankLines_AndReadsAValueWrittenRightBeforeAComment()
+        Dim text = File.ReadAllText(Example).Replace("YMT 0", "YMT 1!metric" & vbLf).Replace("BP0", vbLf & "BP0")
+        Dim mp As cs1ModelParameter = Nothing, sed As cs2Sediment = Nothing, flow As cs3Flow = Nothing, hyd As cs4Hydrology = Nothing
+        Using d As New Dialogs()
+            Load(TempFile(text), mp, sed, flow, hyd)
+        End Using
+        Assert.Equal(1, mp.iMetric)
+        Assert.Equal(2, sed.nBPL)
+        Assert.Equal(6, hyd.nXHY)
+    End Sub
+
+    <Fact>
+    Public Sub Import_ReadsASensitivityRecordBesideSeveralEquations_AndCheckReportsIt()
+        Dim text = File.ReadAllText(Example).Replace("SEQ WILCOCK", "SEQ WILCOCK" & vbLf & "SEC 0.03 0.9")
+        Dim mp As cs1ModelParameter = Nothing, sed As cs2Sediment = Nothing, flow As cs3Flow = Nothing, hyd As cs4Hydrology = Nothing
+        Using d As New Dialogs()
+            Load(TempFile(text), mp, sed, flow, hyd)
+        End Using
+        Assert.True(sed.SensitivityAnalysis)
+        Assert.Equal(0.9, sed.coefUsed.coef2Min)
+        Assert.Equal(5, flow.nXST)
+        Dim msg = ""
+        checkInputData(mp, sed, flow, hyd, msg, 0)
+        Assert.Equal("SEC: sensitivity analysis needs exactly one equation, 3 selected" & vbCrLf, msg)
+    End Sub
+
+    <Fact>
     Public Sub Import_RefusesARecordOutOfOrder()
         Dim lines = File.ReadAllLines(Example).ToList()
         Dim steps = lines.FindIndex(Function(l) l.StartsWith("XHY"))

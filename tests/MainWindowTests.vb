@@ -47,7 +47,19 @@ Public Class MainWindowTests
             plot.ExportFigureToolStripMenuItem.PerformClick()
         End Using
         Assert.True(New FileInfo(figure).Length > 0)
+        ' An export cancelled after that writes nothing.
+        File.Delete(figure)
+        Using d As New Dialogs()
+            plot.ExportFigureToolStripMenuItem.PerformClick()
+        End Using
+        Assert.False(File.Exists(figure))
         plot.Close()
+
+        ' A new import closes Plot until the next run.
+        Using d As New Dialogs(Example)
+            main.menuInput.PerformClick()
+        End Using
+        Assert.False(main.miPlot.Enabled)
         main.Hide()
     End Sub
 
@@ -75,8 +87,10 @@ Public Class MainWindowTests
             main.menuInput.PerformClick()
             main.menuSaveProjectAs.PerformClick()
             Assert.Contains("R2-high", File.ReadAllText(data))
+            Assert.Contains("Output File name:" & data, d.AllText)
+            ' The project records the data file written beside it.
             main.menuOpenProject.PerformClick()
-            Assert.Contains("Input File name:" & Example, d.AllText)
+            Assert.Contains("Input File name:" & data, d.AllText)
         End Using
         File.Delete(data)
         Assert.True(main.menuSaveProject.Enabled)
@@ -84,7 +98,7 @@ Public Class MainWindowTests
         Using d As New Dialogs()
             main.menuSaveProject.PerformClick()
         End Using
-        Assert.Equal(Example, File.ReadAllLines(project)(0))
+        Assert.Equal(data, File.ReadAllLines(project)(0))
         Assert.Contains("R2-high", File.ReadAllText(data))
         main.Hide()
     End Sub
