@@ -357,7 +357,7 @@ Public Class fm0SRHMMainMenu
         End With
     End Sub
 
-    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuHydrology.Click
+    Private Sub menuHydrology_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuHydrology.Click
         Dim objHydrology As fm4Hydrology
 
         objHydrology = New fm4Hydrology
@@ -399,7 +399,7 @@ Public Class fm0SRHMMainMenu
         End Try
     End Sub
 
-    Private Sub menuRunSedimentCapacity_Click_1(ByVal sender As System.Object, _
+    Private Sub menuRunSedimentCapacity_Click(ByVal sender As System.Object, _
                                                 ByVal e As System.EventArgs) Handles menuRunSedimentCapacity.Click
 
         Try

@@ -47,7 +47,7 @@ Public Class fm1ModelParameters
         UndoToolStripMenuItem.Enabled = False
     End Sub
 
-    Private Sub ButtonFinish_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btFinish.Click
+    Private Sub btFinish_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btFinish.Click
         With (ModelParameter)
 
             .Title = rtbProjectTitle.Text
@@ -73,11 +73,11 @@ Public Class fm1ModelParameters
 
     End Sub
 
-    Private Sub ButtonCannel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCancel.Click
+    Private Sub btCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCancel.Click
         Me.Close()
     End Sub
 
-    Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btHelp.Click
+    Private Sub btHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btHelp.Click
         Help.ShowHelp(Me, "Source\DORSANEX-Capacity_help.chm", HelpNavigator.TableOfContents, "")
     End Sub
 
@@ -153,7 +153,7 @@ Public Class fm1ModelParameters
         undoPrepare()
     End Sub
 
-    Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveModelParametersToolStripMenuItem.Click
+    Private Sub SaveModelParametersToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveModelParametersToolStripMenuItem.Click
         Dim file As System.IO.StreamWriter
 
         If (ModelParameter.FileName <> "") Then
@@ -175,7 +175,7 @@ Public Class fm1ModelParameters
         End If
     End Sub
 
-    Private Sub SaveAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveModelParametersAsToolStripMenuItem.Click
+    Private Sub SaveModelParametersAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveModelParametersAsToolStripMenuItem.Click
         Dim file As System.IO.StreamWriter
 
         SaveFileDialog1.Filter = "Model Parameter files (*.DAT)|*.dat"
@@ -293,7 +293,7 @@ Public Class fm1ModelParameters
     ''' The radio buttons are compared with the last snapshot, so a step is added only when the unit
     ''' choice differs from it.
     ''' </summary>
-    Private Sub grpmetrico_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles grpmetricOption.Leave
+    Private Sub grpmetricOption_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles grpmetricOption.Leave
         With (Me.ModelParameterLocal)
 
             If (Me.rbMetric.Checked = True And .iMetric <> 1) Then

@@ -13,7 +13,7 @@ Public Class fm3Flow
 #Region "Form functions"
 
 
-    Private Sub fm2Flow_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub fm3Flow_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.current = 0
         UndoToolStripMenuItem.Enabled = False
@@ -23,16 +23,16 @@ Public Class fm3Flow
         FlowLocal = New cs3Flow
         cs3Flow.Copy(Flow, FlowLocal)
 
-        ' FlowLocal itself is stored as history entry 0 here. The updatefm2Flow call that follows
+        ' FlowLocal itself is stored as history entry 0 here. The updatefm3Flow call that follows
         ' replaces FlowLocal with a new object, so later grid edits never write into the stored
         ' entry. Keep that call after the Add.
         Me.FlowArray.Add(FlowLocal)
 
-        Call updatefm2Flow()
+        Call updatefm3Flow()
         Call updatedgvFlow()
 
     End Sub
-    Private Sub updatefm2Flow()
+    Private Sub updatefm3Flow()
         FlowLocal = New cs3Flow
         ' Always copy into a fresh cs3Flow rather than pointing FlowLocal at the history entry.
         ' Otherwise edits would change the snapshot that Undo returns to.
@@ -187,7 +187,7 @@ Public Class fm3Flow
         Catch ex As Exception
             MsgBox("error opening file.")
             ' The history keeps what it held, and the form shows its current entry again.
-            Call updatefm2Flow()
+            Call updatefm3Flow()
             Call updatedgvFlow()
             Exit Sub
         Finally
@@ -206,10 +206,10 @@ Public Class fm3Flow
         UndoToolStripMenuItem.Enabled = False
         RedoToolStripMenuItem.Enabled = False
 
-        Call updatefm2Flow()
+        Call updatefm3Flow()
         Call updatedgvFlow()
     End Sub
-    Private Sub SaveBCToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveFlowToolStripMenuItem.Click
+    Private Sub SaveFlowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveFlowToolStripMenuItem.Click
         Dim sw As System.IO.StreamWriter
         ' Grid edits are moved into FlowLocal before writing. Flow is updated even when no file
         ' name is set or the write fails.
@@ -229,7 +229,7 @@ Public Class fm3Flow
         cs3Flow.Copy(Me.FlowLocal, Me.Flow)
 
     End Sub
-    Private Sub SaveBCAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveFlowAsToolStripMenuItem.Click
+    Private Sub SaveFlowAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveFlowAsToolStripMenuItem.Click
         Dim sw As System.IO.StreamWriter
         Call SaveVariables()
         Me.SaveFileDialog1.Filter = "Flow files (*.DAT)|*.dat"
@@ -315,7 +315,7 @@ Public Class fm3Flow
         ' There is no bounds check on current. Undo must stay disabled while current is 0, and
         ' Redo while current is the last index.
         Me.current -= 1
-        Call updatefm2Flow()
+        Call updatefm3Flow()
         Call updatedgvFlow()
         If Me.current <= 0 Then
             Me.UndoToolStripMenuItem.Enabled = False
@@ -325,7 +325,7 @@ Public Class fm3Flow
 
     Private Sub RedoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RedoToolStripMenuItem.Click
         Me.current += 1
-        Call updatefm2Flow()
+        Call updatefm3Flow()
         Call updatedgvFlow()
         If Me.current >= Me.FlowArray.Count - 1 Then
             Me.RedoToolStripMenuItem.Enabled = False
@@ -422,7 +422,7 @@ Public Class fm3Flow
 #End Region
 
 #Region "flow datagridview"
-    Private Sub dgvFlow_KewDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvFlow.KeyDown
+    Private Sub dgvFlow_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvFlow.KeyDown
 
         'Allowing clipboard operation such as copy, Cut, Paste 
         If e.Control And e.KeyCode = Keys.X Or e.KeyCode = Keys.Delete Then

@@ -5,7 +5,7 @@ Public Class fm4Hydrology
     Dim HydrologyArray As New ArrayList
     Public sourceSelected As Integer
     Private count As Integer
-    Private Sub fm2Hydrology_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub fm4Hydrology_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         current = 0
         UndoToolStripMenuItem.Enabled = False
         RedoToolStripMenuItem.Enabled = False
@@ -13,10 +13,10 @@ Public Class fm4Hydrology
         cs4Hydrology.Copy(Hydrology, HydrologyLocal)
         HydrologyArray.Add(HydrologyLocal)
         ' Same reason as after a file load: HydrologyLocal is now a separate copy of entry 0.
-        updatefm2Hydrology()
+        updatefm4Hydrology()
         updatedgvHydrology()
     End Sub
-    Private Sub updatefm2Hydrology()
+    Private Sub updatefm4Hydrology()
         ' A new object is needed because HydrologyLocal may still be the instance held in
         ' HydrologyArray.
         HydrologyLocal = New cs4Hydrology
@@ -130,7 +130,7 @@ Public Class fm4Hydrology
         Catch ex As Exception
             MsgBox("error opening file.")
             ' The history keeps what it held, and the form shows its current entry again.
-            updatefm2Hydrology()
+            updatefm4Hydrology()
             updatedgvHydrology()
             Exit Sub
         Finally
@@ -151,11 +151,11 @@ Public Class fm4Hydrology
 
         ' HydrologyLocal was stored in the array itself, not as a copy. This call replaces it with
         ' a fresh copy, so later edits do not change the stored entry.
-        updatefm2Hydrology()
+        updatefm4Hydrology()
         updatedgvHydrology()
     End Sub
 
-    Private Sub SaveBCToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveHydrologyToolStripMenuItem.Click
+    Private Sub SaveHydrologyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveHydrologyToolStripMenuItem.Click
         ' save current hydrology to existing file
         If HydrologyLocal.FileName <> "" Then
             Try
@@ -178,7 +178,7 @@ Public Class fm4Hydrology
 
     End Sub
 
-    Private Sub SaveBCAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveHydrologyAsToolStripMenuItem.Click
+    Private Sub SaveHydrologyAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveHydrologyAsToolStripMenuItem.Click
         SaveFileDialog1.Filter = "Hydrology files (*.DAT)|*.dat"
         If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Try
@@ -253,7 +253,7 @@ Public Class fm4Hydrology
     Private Sub UndoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UndoToolStripMenuItem.Click
         ' The menu item is only enabled while current > 0, so current does not go below 0.
         current = current - 1
-        updatefm2Hydrology()
+        updatefm4Hydrology()
         updatedgvHydrology()
         If current <= 0 Then
             UndoToolStripMenuItem.Enabled = False
@@ -262,7 +262,7 @@ Public Class fm4Hydrology
     End Sub
     Private Sub RedoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RedoToolStripMenuItem.Click
         current = current + 1
-        updatefm2Hydrology()
+        updatefm4Hydrology()
         updatedgvHydrology()
         ' Redo stays available only while newer entries exist after current.
         If current >= HydrologyArray.Count - 1 Then
@@ -339,7 +339,7 @@ Public Class fm4Hydrology
         End With
     End Sub
 
-    Private Sub dgvHydrology_KewDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvHydrology.KeyDown
+    Private Sub dgvHydrology_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvHydrology.KeyDown
         ' Cut
         If e.Control And e.KeyCode = Keys.X Or e.KeyCode = Keys.Delete Then
             cutCells(dgvHydrology)
@@ -387,7 +387,7 @@ Public Class fm4Hydrology
 
         End If
     End Sub
-    Private Sub fm2Hydrology_resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub fm4Hydrology_resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' The buttons keep fixed offsets from the right and bottom edges, 100 px apart; the grid
         ' fills the rest.
         btFinish.Location = New Point(Me.Width - 300, Me.Height - 70)

@@ -378,7 +378,7 @@ Public Class fmPlot
         End With
     End Sub
 
-    Private Sub MouseDown_Load(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ZedGraphControl1.MouseDown
+    Private Sub ZedGraphControl1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ZedGraphControl1.MouseDown
         xMouseDown = e.X
         yMouseDown = e.Y
         Dim i, j, k As Integer
@@ -429,7 +429,7 @@ Public Class fmPlot
     ''' plotted curves hold their own point lists, so edits to xValue and yValue show only after
     ''' CreateGraph runs again.
     ''' </summary>
-    Private Sub MouseUp_Load(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ZedGraphControl1.MouseUp
+    Private Sub ZedGraphControl1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ZedGraphControl1.MouseUp
         xMouseUp = e.X
         yMouseUp = e.Y
         Dim i As Integer
@@ -518,7 +518,7 @@ Public Class fmPlot
 
     End Sub
 
-    Private Sub MouseMove_Load(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ZedGraphControl1.MouseMove
+    Private Sub ZedGraphControl1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ZedGraphControl1.MouseMove
         xMouseMove = e.X
         yMouseMove = e.Y
         ' Only a grabbed point (state 2) follows the cursor. Each move writes the converted
@@ -656,7 +656,7 @@ Public Class fmPlot
     ''' changes nothing. Each notch moves every limit by 2% of that span: wheel forward narrows a
     ''' 0..100 axis to 2..98.
     ''' </summary>
-    Private Sub MouseWheel_Load(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
+    Private Sub fmPlot_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
         If e.Delta > 0 Then
             myPane.XAxis.Scale.Min = myPane.XAxis.Scale.Min + dx / 50.0
             myPane.YAxis.Scale.Min = myPane.YAxis.Scale.Min + dy / 50.0
@@ -710,7 +710,7 @@ Public Class fmPlot
         Me.ZedGraphControl1.Refresh()
     End Sub
 
-    Private Sub SetMinYCoordianteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetMinYCoordinateToolStripMenuItem.Click
+    Private Sub SetMinYCoordinateToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetMinYCoordinateToolStripMenuItem.Click
         Dim Yaxis_value As String = InputBox("Please minimum y coordinate:", "FORMAT", CStr(yMin))
 
         If Yaxis_value = "" Then
