@@ -28,10 +28,10 @@ Partial Class fm3Flow
         Me.CopyToolStripMenu = New System.Windows.Forms.ToolStripMenuItem
         Me.PasteToolStripMenu = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator
-        Me.InsertRowswToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.ClearAllwToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.InsertRowsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.DeleteRowsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator
-        Me.DeleteARowToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ClearAllToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator
         Me.SetRowNumbersToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip
@@ -39,7 +39,7 @@ Partial Class fm3Flow
         Me.InputBCFromFileToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.SaveFlowToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.SaveFlowAsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.AddAPointSourceToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.EditToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.UndoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.RedoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator
@@ -69,8 +69,8 @@ Partial Class fm3Flow
         '
         'ContextMenuStrip1
         '
-        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CutToolStripMenu, Me.CopyToolStripMenu, Me.PasteToolStripMenu, Me.ToolStripSeparator1, Me.InsertRowswToolStripMenuItem, Me.ClearAllwToolStripMenuItem, Me.ToolStripSeparator2, Me.DeleteARowToolStripMenuItem, Me.ToolStripSeparator3, Me.SetRowNumbersToolStripMenuItem})
-        Me.ContextMenuStrip1.Name = "ContextMenuStrip2"
+        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CutToolStripMenu, Me.CopyToolStripMenu, Me.PasteToolStripMenu, Me.ToolStripSeparator1, Me.InsertRowsToolStripMenuItem, Me.DeleteRowsToolStripMenuItem, Me.ToolStripSeparator2, Me.ClearAllToolStripMenuItem, Me.ToolStripSeparator3, Me.SetRowNumbersToolStripMenuItem})
+        Me.ContextMenuStrip1.Name = "ContextMenuStrip1"
         Me.ContextMenuStrip1.Size = New System.Drawing.Size(169, 176)
         '
         'CutToolStripMenu
@@ -96,28 +96,28 @@ Partial Class fm3Flow
         Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
         Me.ToolStripSeparator1.Size = New System.Drawing.Size(165, 6)
         '
-        'InsertRowswToolStripMenuItem
+        'InsertRowsToolStripMenuItem
         '
-        Me.InsertRowswToolStripMenuItem.Name = "InsertRowswToolStripMenuItem"
-        Me.InsertRowswToolStripMenuItem.Size = New System.Drawing.Size(168, 22)
-        Me.InsertRowswToolStripMenuItem.Text = "Insert Rows"
+        Me.InsertRowsToolStripMenuItem.Name = "InsertRowsToolStripMenuItem"
+        Me.InsertRowsToolStripMenuItem.Size = New System.Drawing.Size(168, 22)
+        Me.InsertRowsToolStripMenuItem.Text = "Insert Rows"
         '
-        'ClearAllwToolStripMenuItem
+        'DeleteRowsToolStripMenuItem
         '
-        Me.ClearAllwToolStripMenuItem.Name = "ClearAllwToolStripMenuItem"
-        Me.ClearAllwToolStripMenuItem.Size = New System.Drawing.Size(168, 22)
-        Me.ClearAllwToolStripMenuItem.Text = "Delete Rows"
+        Me.DeleteRowsToolStripMenuItem.Name = "DeleteRowsToolStripMenuItem"
+        Me.DeleteRowsToolStripMenuItem.Size = New System.Drawing.Size(168, 22)
+        Me.DeleteRowsToolStripMenuItem.Text = "Delete Rows"
         '
         'ToolStripSeparator2
         '
         Me.ToolStripSeparator2.Name = "ToolStripSeparator2"
         Me.ToolStripSeparator2.Size = New System.Drawing.Size(165, 6)
         '
-        'DeleteARowToolStripMenuItem
+        'ClearAllToolStripMenuItem
         '
-        Me.DeleteARowToolStripMenuItem.Name = "DeleteARowToolStripMenuItem"
-        Me.DeleteARowToolStripMenuItem.Size = New System.Drawing.Size(168, 22)
-        Me.DeleteARowToolStripMenuItem.Text = "Clear All"
+        Me.ClearAllToolStripMenuItem.Name = "ClearAllToolStripMenuItem"
+        Me.ClearAllToolStripMenuItem.Size = New System.Drawing.Size(168, 22)
+        Me.ClearAllToolStripMenuItem.Text = "Clear All"
         '
         'ToolStripSeparator3
         '
@@ -132,7 +132,7 @@ Partial Class fm3Flow
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileToolStripMenuItem, Me.AddAPointSourceToolStripMenuItem})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileToolStripMenuItem, Me.EditToolStripMenuItem})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(827, 24)
@@ -167,12 +167,12 @@ Partial Class fm3Flow
         Me.SaveFlowAsToolStripMenuItem.Size = New System.Drawing.Size(192, 22)
         Me.SaveFlowAsToolStripMenuItem.Text = "Save Flow As"
         '
-        'AddAPointSourceToolStripMenuItem
+        'EditToolStripMenuItem
         '
-        Me.AddAPointSourceToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.UndoToolStripMenuItem, Me.RedoToolStripMenuItem, Me.ToolStripSeparator4})
-        Me.AddAPointSourceToolStripMenuItem.Name = "AddAPointSourceToolStripMenuItem"
-        Me.AddAPointSourceToolStripMenuItem.Size = New System.Drawing.Size(39, 20)
-        Me.AddAPointSourceToolStripMenuItem.Text = "Edit"
+        Me.EditToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.UndoToolStripMenuItem, Me.RedoToolStripMenuItem, Me.ToolStripSeparator4})
+        Me.EditToolStripMenuItem.Name = "EditToolStripMenuItem"
+        Me.EditToolStripMenuItem.Size = New System.Drawing.Size(39, 20)
+        Me.EditToolStripMenuItem.Text = "Edit"
         '
         'UndoToolStripMenuItem
         '
@@ -324,7 +324,7 @@ Partial Class fm3Flow
     End Sub
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
     Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents AddAPointSourceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents InputBCFromFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SaveFlowToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SaveFlowAsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -335,9 +335,9 @@ Partial Class fm3Flow
     Friend WithEvents btFinish As System.Windows.Forms.Button
     Friend WithEvents HelpPrvFlow As System.Windows.Forms.HelpProvider
     Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents InsertRowswToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ClearAllwToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents DeleteARowToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InsertRowsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteRowsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClearAllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SetRowNumbersToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CutToolStripMenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CopyToolStripMenu As System.Windows.Forms.ToolStripMenuItem

@@ -437,9 +437,8 @@ Public Class fm3Flow
     Private Sub ContextMenuStrip1_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ContextMenuStrip1.ItemClicked
 
 
-        ' The action is chosen by the item's display text, not by its name. The item named
-        ' ClearAll shows "Delete Rows" and the item named DeleteARow shows "Clear All". Changing a
-        ' Text in the designer breaks the match here.
+        ' The action is chosen by the item's display text, not by its name. Changing a Text in the
+        ' designer breaks the match here.
         Dim c As String = (e.ClickedItem.ToString)
 
         If c = "Cut" Then

@@ -357,9 +357,8 @@ Public Class fm4Hydrology
     Private Sub ContextMenuStrip1_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ContextMenuStrip1.ItemClicked
 
         Dim selectedName As String
-        ' Dispatch is by the visible item text, not the control name. The "Delete Rows" text
-        ' belongs to ClearAllwToolStripMenuItem and "Clear All" to DeleteARowToolStripMenuItem, so
-        ' changing the menu text breaks these branches.
+        ' Dispatch is by the visible item text, not the control name, so changing the menu text
+        ' breaks these branches.
         selectedName = e.ClickedItem.ToString()
         If selectedName = "Cut" Then
             cutCells(dgvHydrology)
