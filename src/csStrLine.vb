@@ -3,7 +3,7 @@ Public Class csStrLine
     Private intSize As Int16  ' Size of strDataArr (array)
     Private strText As String  ' Real data
     Private strData As String  ' String of data
-    Private strCommend As String 'String of commend
+    Private strComment As String 'String of comment
     Sub New(ByVal Line As String)
         Dim delimiteChar() As Char = {" ", ",", vbTab}
         Dim intPos As Int16
@@ -14,10 +14,10 @@ Public Class csStrLine
         If intPos >= 0 Then
             intLength = Line.Length - intPos
             strText = Line.Substring(0, intPos)
-            strCommend = Line.Substring(intPos, intLength)
+            strComment = Line.Substring(intPos, intLength)
         Else
             strText = Line
-            strCommend = ""
+            strComment = ""
         End If
         ' Delimiter runs are collapsed first so that Split gives one element per value, e.g. "1
         ' ,\t2" becomes "1 2" and splits into {"1","2"}.
@@ -49,12 +49,12 @@ Public Class csStrLine
             Return strData
         End Get
     End Property
-    Public Property Commend() As String
+    Public Property Comment() As String
         Set(ByVal Value As String)
-            strCommend = Value
+            strComment = Value
         End Set
         Get
-            Return strCommend
+            Return strComment
         End Get
     End Property
     'Real data

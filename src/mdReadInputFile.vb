@@ -130,8 +130,8 @@ Module mdReadInputFile
         Dim value As Double
         Dim StrDataArr(100) As String
         value = 1.0E+11
-        Dim commend As String = ""
-        Dim commit As String = ""
+        Dim comment As String = ""
+        Dim text As String = ""
         Dim tempTitle As String
 
 
@@ -142,7 +142,7 @@ Module mdReadInputFile
 
             If PRIN >= 2 Then MsgBox("before " & RecordName)
             Do
-                Read1Line(LinenoRead, Lineoftext, commend, commit, StrDataArr)
+                Read1Line(LinenoRead, Lineoftext, comment, text, StrDataArr)
                 If PRIN >= 3 Then MsgBox(LinenoRead & Lineoftext(LinenoRead))
 
                 ' A file with no YTT lines is accepted and leaves the title empty.
@@ -176,7 +176,7 @@ Module mdReadInputFile
             If PRIN >= 2 Then MsgBox("before " & RecordName)
 
             ' ndata = 1 means the YMT record must carry exactly one value.
-            Read1Record(ndata, LinenoRead, RecordName, Lineoftext, commend, commit, StrDataArr, PRIN)
+            Read1Record(ndata, LinenoRead, RecordName, Lineoftext, comment, text, StrDataArr, PRIN)
             CheckRange(RecordName, 0, 1, StrDataArr(1), result)
             ModelParameter.iMetric = CInt(result)
             If PRIN >= 3 Then MsgBox("YTM" & LinenoRead & Lineoftext(LinenoRead))
@@ -200,7 +200,7 @@ Module mdReadInputFile
                             ByRef Sediment As cs2Sediment, ByVal PRIN As Int32)
 
         Dim iTemp As Int32
-        Dim commit As String = ""
+        Dim comment As String = ""
         Dim recordType As Int32 = 0
         Const value As Double = 1.0E+11
         Dim nrow As Int32
@@ -213,7 +213,7 @@ Module mdReadInputFile
         Dim XSG(), YSG() As Double, str As String
         Dim fraction_BPL_i As Double
         Dim BPLforce(,) As Double
-        Dim nCollun As Int32
+        Dim nColumn As Int32
         Dim nbpl As Int32
         Dim nseq As Int32
         Dim nsec As Int32
@@ -245,7 +245,7 @@ Module mdReadInputFile
                 ' Resetting to -1 on each row lets every YSG record carry either 2 or 3 values
                 ' independently.
                 iTemp = -1
-                Read1Record(iTemp, LinenoRead, RecordName, Lineoftext, commit, ssed, StrDataArr, PRIN)
+                Read1Record(iTemp, LinenoRead, RecordName, Lineoftext, comment, ssed, StrDataArr, PRIN)
                 CheckRange(RecordName, 0, value, StrDataArr(1), result)
                 Sediment.drl(i) = result
                 CheckRange(RecordName, 0, value, StrDataArr(2), result)
@@ -279,22 +279,22 @@ Module mdReadInputFile
             Dim nrow2 As Int32 = nbpl
             ' Each BPL row must hold one fraction per size class, so the column count equals the
             ' number of YSG records.
-            nCollun = nrow
+            nColumn = nrow
             ReDim XSG(nbpl - 1), YSG(nbpl - 1)
             If nrow2 > 0 Then
-                ReDim BPLforce(nrow2 - 1, nCollun - 1)
+                ReDim BPLforce(nrow2 - 1, nColumn - 1)
                 If PRIN >= 2 Then MsgBox("after redim a")
-                ReDim Sediment.fraction_BPL(nrow2 - 1, nCollun - 1)
+                ReDim Sediment.fraction_BPL(nrow2 - 1, nColumn - 1)
                 If PRIN >= 2 Then MsgBox("after redim b")
 
                 ' First reads a header record whose first two characters match "BP", then exactly
                 ' nrow2 BPL rows.
-                ReadMultipleRecords(LinenoRead, RecordName, recordType, Lineoftext, nCollun, nrow2, XSG, YSG, BPLforce, PRIN)
+                ReadMultipleRecords(LinenoRead, RecordName, recordType, Lineoftext, nColumn, nrow2, XSG, YSG, BPLforce, PRIN)
 
                 With Sediment
                     For i = 0 To nrow2 - 1
                         fraction_BPL_i = 0.0
-                        For j = 0 To nCollun - 1
+                        For j = 0 To nColumn - 1
                             .fraction_BPL(i, j) = BPLforce(i, j)
                             fraction_BPL_i = fraction_BPL_i + BPLforce(i, j)
                         Next
@@ -305,7 +305,7 @@ Module mdReadInputFile
                             Or _
                             (fraction_BPL_i > 0.98 And fraction_BPL_i < 1.02) _
                         Then
-                            For j = 0 To nCollun - 1
+                            For j = 0 To nColumn - 1
                                 .fraction_BPL(i, j) = .fraction_BPL(i, j) / fraction_BPL_i
                             Next
                         Else
@@ -344,7 +344,7 @@ Module mdReadInputFile
             For i = 0 To nseq - 1
                 ' Each SEQ record must carry exactly one value.
                 iTemp = 1
-                Read1Record(iTemp, LinenoRead, RecordName, Lineoftext, commit, ssed, StrDataArr, PRIN)
+                Read1Record(iTemp, LinenoRead, RecordName, Lineoftext, comment, ssed, StrDataArr, PRIN)
                 ' The equation may be given as an index from 0 to 26 or as a name. A name is
                 ' upper-cased before it is converted to an index.
                 If IsNumeric(StrDataArr(1)) Then
@@ -381,7 +381,7 @@ Module mdReadInputFile
                 ' sensitivity analysis with other than one equation.
                     With Sediment
                         .SensitivityAnalysis = True
-                        Read1Record(iTemp, LinenoRead, RecordName, Lineoftext, commit, ssed, StrDataArr, PRIN)
+                        Read1Record(iTemp, LinenoRead, RecordName, Lineoftext, comment, ssed, StrDataArr, PRIN)
                         Select Case iTemp
                             Case 6
                                 ' The six-value form gives min, max and count for each
@@ -480,8 +480,8 @@ Module mdReadInputFile
         Dim ndata As Int32
         Dim RecordName As String
         Dim StrDataArr(100) As String
-        Dim commend As String = ""
-        Dim commit As String = ""
+        Dim comment As String = ""
+        Dim text As String = ""
 
         With Flow
             nrow = .nXST
@@ -506,7 +506,7 @@ Module mdReadInputFile
 
 
                 For i = 0 To nrow - 1
-                    Read1Record(ndata, LinenoRead, RecordName, Lineoftext, commend, commit, StrDataArr, PRIN)
+                    Read1Record(ndata, LinenoRead, RecordName, Lineoftext, comment, text, StrDataArr, PRIN)
                     .description(i) = StrDataArr(1)
                     ' value (1.0E+11) serves as the upper bound for quantities with no specific
                     ' maximum.
@@ -577,8 +577,8 @@ Module mdReadInputFile
         Dim ndata As Int32
         Dim RecordName As String
         Dim StrDataArr(100) As String
-        Dim commend As String = ""
-        Dim commit As String = ""
+        Dim comment As String = ""
+        Dim text As String = ""
 
         With Hydrology
             nrow = .nXHY
@@ -596,7 +596,7 @@ Module mdReadInputFile
                 ReDim .indexRiverReach(nrow - 1)
 
                 For i = 0 To nrow - 1
-                    Read1Record(ndata, LinenoRead, RecordName, Lineoftext, commend, commit, StrDataArr, PRIN)
+                    Read1Record(ndata, LinenoRead, RecordName, Lineoftext, comment, text, StrDataArr, PRIN)
                     .description(i) = StrDataArr(1)
                     CheckRange(RecordName, 0, value, StrDataArr(2), result)
                     .discharge(i) = result
@@ -626,7 +626,7 @@ Module mdReadInputFile
     ''' A line is a comment when its first three characters are "***". A line shorter than three
     ''' characters holds no record and is skipped the same way.
     ''' </summary>
-    Private Function IsCommend(ByVal Lineoftext As String) As Boolean
+    Private Function IsComment(ByVal Lineoftext As String) As Boolean
         If Lineoftext.Length >= 3 AndAlso Lineoftext.Substring(0, 3) <> "***" Then
             Return False
         Else
@@ -639,13 +639,13 @@ Module mdReadInputFile
     ''' record name and the values start at index 1.
     ''' </summary>
     Private Sub Read1Line(ByRef LinenoRead As Int32, ByVal Lineoftext() As String, _
-                         ByRef Commend As String, ByRef Text As String, ByRef StrDataArr() As String)
+                         ByRef Comment As String, ByRef Text As String, ByRef StrDataArr() As String)
         Do
             LinenoRead = LinenoRead + 1
-        Loop While IsCommend(Lineoftext(LinenoRead))
+        Loop While IsComment(Lineoftext(LinenoRead))
         With New csStrLine(Lineoftext(LinenoRead))
             StrDataArr = .strDataArr
-            Commend = .Commend
+            Comment = .Comment
             Text = .Text
         End With
     End Sub
@@ -657,14 +657,14 @@ Module mdReadInputFile
     ''' carry exactly ndata values. A wrong name raises error 60 and a wrong count raises error 62.
     ''' </summary>
     Private Sub Read1Record(ByRef ndata As Int32, ByRef LinenoRead As Int32, ByVal RecordName As String, _
-                             ByRef Lineoftext() As String, ByRef Commend As String, ByRef Text As String, _
+                             ByRef Lineoftext() As String, ByRef Comment As String, ByRef Text As String, _
                              ByRef StrDataArr() As String, ByVal PRIN As Int32)
 
         Dim str As String
 
-        Read1Line(LinenoRead, Lineoftext, Commend, Text, StrDataArr)
+        Read1Line(LinenoRead, Lineoftext, Comment, Text, StrDataArr)
 
-        If PRIN > 4 Then MsgBox(RecordName & "  " & Text & Commend)
+        If PRIN > 4 Then MsgBox(RecordName & "  " & Text & Comment)
 
         If StrDataArr(0) <> RecordName Then
             str = "Error in reading " & RecordName & " in line " & LinenoRead & ControlChars.CrLf
@@ -712,28 +712,28 @@ Module mdReadInputFile
     ''' </summary>
     Private Sub ReadMultipleRecords(ByRef lineNoRead As Int32, ByVal RecordName As String, _
                                     ByRef recordType As Int32, ByVal LineOfText() As String, _
-                                    ByVal collum As Int32, ByVal row As Int32, _
+                                    ByVal column As Int32, ByVal row As Int32, _
                          ByVal xs_XSG() As Double, ByVal ys_XSG() As Double,
                          ByRef result(,) As Double, ByVal PRIN As Int32)
 
-        Dim nnn As Int32
-        Dim j, jRemaining As Int32
+        Dim ndata As Int32
+        Dim j, jColumn As Int32
         Dim iStartRow As Int32
-        Dim nrowdummy As Int32
+        Dim remainder As Int32
         Dim StrDataArr(100) As String
-        Dim str, commit As String
-        Dim commend As String
+        Dim str, text As String
+        Dim comment As String
 
         If PRIN >= 3 Then MsgBox("Entering ReadMultipleRecords " & RecordName)
 
-        ' xs collum, ysg row
+        ' xs column, ysg row
 
-        commend = ""
-        commit = ""
+        comment = ""
+        text = ""
 
         ' Skips comments without consuming the header line, so the following Read1Record reads
         ' that header itself.
-        Do While IsCommend(LineOfText(lineNoRead + 1))
+        Do While IsComment(LineOfText(lineNoRead + 1))
             lineNoRead = lineNoRead + 1
         Loop
 
@@ -771,36 +771,36 @@ Module mdReadInputFile
         If PRIN >= 3 Then MsgBox("in ReadMultipleRecords: inside " & str)
         ' Starting at -1 means the first header line sets the value count. Every continuation line
         ' in case 1 or 2 must then carry that same count.
-        nnn = -1
+        ndata = -1
         Select Case recordType
             Case 0
-                Read1Record(nnn, lineNoRead, str, LineOfText, commend, commit, StrDataArr, PRIN)
+                Read1Record(ndata, lineNoRead, str, LineOfText, comment, text, StrDataArr, PRIN)
             Case 1
                 Do
-                    Read1Record(nnn, lineNoRead, str, LineOfText, commend, commit, StrDataArr, PRIN)
-                    For j = 1 To nnn
+                    Read1Record(ndata, lineNoRead, str, LineOfText, comment, text, StrDataArr, PRIN)
+                    For j = 1 To ndata
                         xs_XSG(iStartRow + j - 1) = CDbl(StrDataArr(j))
                     Next
                     ' Continuation lines are read until at least row values have been collected.
-                    iStartRow = iStartRow + nnn
+                    iStartRow = iStartRow + ndata
                 Loop While iStartRow < row
             Case 2
                 Do
-                    Read1Record(nnn, lineNoRead, str, LineOfText, commend, commit, StrDataArr, PRIN)
+                    Read1Record(ndata, lineNoRead, str, LineOfText, comment, text, StrDataArr, PRIN)
                     ' Values in case 2 come in x,y pairs, so the count must be even. For example,
                     ' 6 values give 3 pairs.
-                    Math.DivRem(nnn, 2, nrowdummy)
-                    If nrowdummy <> 0 Then
+                    Math.DivRem(ndata, 2, remainder)
+                    If remainder <> 0 Then
                         MsgBox("Error in ReadSediment: wrong variable number in Record " & RecordName.Substring(0, 2) & "2")
                         Err.Raise(70)
                         Exit Sub
                     End If
 
-                    For j = 1 To (nnn / 2)
+                    For j = 1 To (ndata / 2)
                         xs_XSG(iStartRow + j - 1) = CDbl(StrDataArr(j * 2 - 1))
                         ys_XSG(iStartRow + j - 1) = CDbl(StrDataArr(j * 2))
                     Next
-                    iStartRow = (iStartRow + nnn / 2)
+                    iStartRow = (iStartRow + ndata / 2)
                 Loop While iStartRow < row
         End Select
 
@@ -808,14 +808,14 @@ Module mdReadInputFile
             "in ReadMultipleRecords, after " & RecordName.Substring(0, 2) _
             & "0/" & RecordName.Substring(0, 2) & "1/" & RecordName.Substring(0, 2) & "0")
 
-        If PRIN >= 3 Then MsgBox("in ReadMultipleRecords, before " & RecordName & " " & nnn)
-        ' Each data row must hold exactly collum values.
-        nnn = collum
+        If PRIN >= 3 Then MsgBox("in ReadMultipleRecords, before " & RecordName & " " & ndata)
+        ' Each data row must hold exactly column values.
+        ndata = column
 
         For j = 0 To row - 1
-            Read1Record(nnn, lineNoRead, RecordName, LineOfText, commend, commit, StrDataArr, PRIN)
-            For jRemaining = 0 To collum - 1
-                result(j, jRemaining) = CDbl(StrDataArr(jRemaining + 1))
+            Read1Record(ndata, lineNoRead, RecordName, LineOfText, comment, text, StrDataArr, PRIN)
+            For jColumn = 0 To column - 1
+                result(j, jColumn) = CDbl(StrDataArr(jColumn + 1))
             Next
         Next
 
