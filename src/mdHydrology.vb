@@ -33,72 +33,72 @@ Module mdHydrology
         ReDim result.QsAnnual(nCase - 1, nBPL - 1, nYSG - 1)
         ReDim result.QsAnnualTotalDq(nCase - 1, nBPL - 1, cs4Hydrology.ndq - 1)
         ReDim result.QsAnnualDq(nCase - 1, nBPL - 1, nYSG - 1, cs4Hydrology.ndq - 1)
-        For Its As Integer = 0 To nCase - 1
-            For EZ As Integer = 0 To nBPL - 1
+        For iCase As Integer = 0 To nCase - 1
+            For iReach As Integer = 0 To nBPL - 1
                 ' A reach with no cross sections gets empty arrays, and bc_interp then raises an
                 ' error that the Catch below reports and rethrows.
-                Dim tmpDIS(indexBPL(EZ) - 1) As Double, tmpTotal(indexBPL(EZ) - 1) As Double
-                Dim tmpAll(indexBPL(EZ) - 1, nYSG - 1) As Double
+                Dim tmpDIS(indexBPL(iReach) - 1) As Double, tmpTotal(indexBPL(iReach) - 1) As Double
+                Dim tmpAll(indexBPL(iReach) - 1, nYSG - 1) As Double
                 Dim NN As Integer = 0
-                For FS As Integer = 0 To Flow.nXST - 1
-                    If Flow.indexRiverReach(FS) = EZ + 1 Then
-                        tmpDIS(NN) = Flow.flow_tot(FS)
-                        tmpTotal(NN) = result.QsCapacityTotal(Its, FS)
-                        For YS As Integer = 0 To nYSG - 1
-                            tmpAll(NN, YS) = result.QsCapacity(Its, FS, YS)
-                        Next YS
+                For iXST As Integer = 0 To Flow.nXST - 1
+                    If Flow.indexRiverReach(iXST) = iReach + 1 Then
+                        tmpDIS(NN) = Flow.flow_tot(iXST)
+                        tmpTotal(NN) = result.QsCapacityTotal(iCase, iXST)
+                        For iYSG As Integer = 0 To nYSG - 1
+                            tmpAll(NN, iYSG) = result.QsCapacity(iCase, iXST, iYSG)
+                        Next iYSG
                         NN += 1
                     End If
-                Next FS
+                Next iXST
                 ' sort by ascending order
-                For FS As Integer = 0 To indexBPL(EZ) - 1
-                    For TFS As Integer = FS + 1 To indexBPL(EZ) - 1
-                        If tmpDIS(FS) > tmpDIS(TFS) Then
-                            Swap(tmpDIS(FS), tmpDIS(TFS))
-                            Swap(tmpTotal(FS), tmpTotal(TFS))
-                            For YS As Integer = 0 To nYSG - 1
-                                Swap(tmpAll(FS, YS), tmpAll(TFS, YS))
-                            Next YS
+                For iXST As Integer = 0 To indexBPL(iReach) - 1
+                    For jXST As Integer = iXST + 1 To indexBPL(iReach) - 1
+                        If tmpDIS(iXST) > tmpDIS(jXST) Then
+                            Swap(tmpDIS(iXST), tmpDIS(jXST))
+                            Swap(tmpTotal(iXST), tmpTotal(jXST))
+                            For iYSG As Integer = 0 To nYSG - 1
+                                Swap(tmpAll(iXST, iYSG), tmpAll(jXST, iYSG))
+                            Next iYSG
                         End If
-                    Next TFS
-                Next FS
+                    Next jXST
+                Next iXST
 
                 Try ' linear interpolation
                     With Hydrology
-                        result.QsAnnualTotal(Its, EZ) = 0.0
-                        For YS As Integer = 0 To nYSG - 1
-                            result.QsAnnual(Its, EZ, YS) = 0.0
-                        Next YS
+                        result.QsAnnualTotal(iCase, iReach) = 0.0
+                        For iYSG As Integer = 0 To nYSG - 1
+                            result.QsAnnual(iCase, iReach, iYSG) = 0.0
+                        Next iYSG
                         ' The sums below use +=, so every accumulator must start at zero.
                         For K = 0 To cs4Hydrology.ndq - 1
-                            result.QsAnnualTotalDq(Its, EZ, K) = 0.0
-                            For YS As Integer = 0 To nYSG - 1
-                                result.QsAnnualDq(Its, EZ, YS, K) = 0.0
-                            Next YS
+                            result.QsAnnualTotalDq(iCase, iReach, K) = 0.0
+                            For iYSG As Integer = 0 To nYSG - 1
+                                result.QsAnnualDq(iCase, iReach, iYSG, K) = 0.0
+                            Next iYSG
                         Next K
                         For I = 0 To .nXHY - 1
-                            If EZ <> .indexRiverReach(I) - 1 Then Continue For
+                            If iReach <> .indexRiverReach(I) - 1 Then Continue For
                             ' Capacity is looked up by discharge magnitude, and the sign is
                             ' applied to the load afterwards, so a negative discharge subtracts
                             ' its load.
                             Dim tt As Double = Math.Abs(.discharge(I)), stt As Double ' 08282006
-                            Dim QQ As Double = Math.Sign(.discharge(I)) ' 08102006
+                            Dim flowSign As Double = Math.Sign(.discharge(I)) ' 08102006
                             Dim WEIGHT As Double = .Probability(I)
                             Call bc_interp(tt, stt, tmpDIS, tmpTotal)
                             Call bc_interpArray(tt, tmpY, tmpDIS, tmpAll)
-                            result.QsAnnualTotal(Its, EZ) += QQ * stt * WEIGHT
-                            For YS As Integer = 0 To nYSG - 1
-                                result.QsAnnual(Its, EZ, YS) += QQ * tmpY(YS) * WEIGHT
-                            Next YS
+                            result.QsAnnualTotal(iCase, iReach) += flowSign * stt * WEIGHT
+                            For iYSG As Integer = 0 To nYSG - 1
+                                result.QsAnnual(iCase, iReach, iYSG) += flowSign * tmpY(iYSG) * WEIGHT
+                            Next iYSG
                             ' Only the first threshold above the signed discharge receives the
                             ' load. A discharge at or above every qdq lands in no range, so the
                             ' range sums can fall short of the total.
                             For K = 0 To cs4Hydrology.ndq - 1
                                 If .discharge(I) < cs4Hydrology.qdq(K) Then
-                                    result.QsAnnualTotalDq(Its, EZ, K) += QQ * stt * WEIGHT
-                                    For YS As Integer = 0 To nYSG - 1
-                                        result.QsAnnualDq(Its, EZ, YS, K) += QQ * tmpY(YS) * WEIGHT
-                                    Next YS
+                                    result.QsAnnualTotalDq(iCase, iReach, K) += flowSign * stt * WEIGHT
+                                    For iYSG As Integer = 0 To nYSG - 1
+                                        result.QsAnnualDq(iCase, iReach, iYSG, K) += flowSign * tmpY(iYSG) * WEIGHT
+                                    Next iYSG
                                     Exit For
                                 End If
                             Next K
@@ -112,18 +112,18 @@ Module mdHydrology
                 End Try
                 ' The weighted sums are scaled by 365.25 days. For example, a capacity of 100 at
                 ' probability 0.2 adds 20, which becomes 7305 a year.
-                result.QsAnnualTotal(Its, EZ) *= 365.25
-                For YS As Integer = 0 To nYSG - 1
-                    result.QsAnnual(Its, EZ, YS) *= 365.25
-                Next YS
+                result.QsAnnualTotal(iCase, iReach) *= 365.25
+                For iYSG As Integer = 0 To nYSG - 1
+                    result.QsAnnual(iCase, iReach, iYSG) *= 365.25
+                Next iYSG
                 For K = 0 To cs4Hydrology.ndq - 1
-                    result.QsAnnualTotalDq(Its, EZ, K) *= 365.25
-                    For YS As Integer = 0 To nYSG - 1
-                        result.QsAnnualDq(Its, EZ, YS, K) *= 365.25
-                    Next YS
+                    result.QsAnnualTotalDq(iCase, iReach, K) *= 365.25
+                    For iYSG As Integer = 0 To nYSG - 1
+                        result.QsAnnualDq(iCase, iReach, iYSG, K) *= 365.25
+                    Next iYSG
                 Next K
-            Next EZ
-        Next Its
+            Next iReach
+        Next iCase
     End Sub
 
     ''' <summary>
