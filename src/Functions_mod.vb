@@ -614,9 +614,9 @@ Module Functions_mod
 
         Dim iRowIndex As Integer = startCell.RowIndex
         Dim iColumnIndex As Integer = startCell.ColumnIndex
-        Dim iMaxRowIndex As Integer = iRowIndex + CType(clipboardResult.GetLength(0), Integer) - 1
+        Dim iMaxRowIndex As Integer = iRowIndex + clipboardResult.GetLength(0) - 1
         ' Columns past the grid's last one are dropped, while missing rows are added below.
-        Dim iMaxColumnIndex As Integer = Math.Min(dataGridView1.Columns.Count - 1, iColumnIndex + CType(clipboardResult.GetLength(1), Integer) - 1)
+        Dim iMaxColumnIndex As Integer = Math.Min(dataGridView1.Columns.Count - 1, iColumnIndex + clipboardResult.GetLength(1) - 1)
 
         If (dataGridView1.Rows.Count < (iMaxRowIndex + 1)) Then
             dataGridView1.RowCount = iMaxRowIndex + 1

@@ -418,10 +418,9 @@ Public Class cs2Sediment
     Public Shared Function isedToFullName(ByVal ised As Integer) As String
         Dim ssed As String = isedToSsed(ised)
         If [Enum].IsDefined(GetType(sedEqUsed), ssed) Then
-            Dim num As Integer = CInt([Enum].Parse(GetType(sedEqUsed), ssed, True))
             ' The prefix is always two digits, because FullNameToised reads exactly the first two
             ' characters back.
-            Dim prefix As String = num.ToString("00")
+            Dim prefix As String = CInt([Enum].Parse(GetType(sedEqUsed), ssed, True)).ToString("00")
             Select Case ised
                 Case 0
                     Return prefix + ". Engelund and Hansen’s method"

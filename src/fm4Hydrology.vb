@@ -4,7 +4,6 @@ Public Class fm4Hydrology
     Public HydrologyLocal As New cs4Hydrology
     Dim HydrologyArray As New ArrayList
     Public sourceSelected As Integer
-    Private count As Integer
     Private Sub fm4Hydrology_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         current = 0
         UndoToolStripMenuItem.Enabled = False
@@ -21,8 +20,7 @@ Public Class fm4Hydrology
         ' HydrologyArray.
         HydrologyLocal = New cs4Hydrology
         cs4Hydrology.Copy(HydrologyArray.Item(current), HydrologyLocal)
-        Dim dgiHydrology = HydrologyLocal
-        If dgiHydrology.FileName = "" Then
+        If HydrologyLocal.FileName = "" Then
             SaveHydrologyToolStripMenuItem.Enabled = False
         End If
         ' PRIN is reset to 0 each time a history entry is shown, and it is later passed to
@@ -33,26 +31,24 @@ Public Class fm4Hydrology
         updatedgvHydrology()
     End Sub
     Private Sub updatedgvHydrology()
-        Dim dgiHydrology = HydrologyLocal
-        Dim dgv = dgvHydrology
         ' Always shows at least two rows, so an empty data set (nXHY = 0) still gives editable
         ' rows. The grid's empty new row follows the nXHY data rows.
-        dgv.RowCount = Math.Max(2, dgiHydrology.nXHY + 1)
-        dgv.ColumnCount = 4
-        For i = 0 To dgiHydrology.nXHY - 1
-            dgv.Rows(i).HeaderCell.Value = CStr(i + 1)
-            dgv.Rows(i).Cells(0).Value = dgiHydrology.description(i)
-            dgv.Rows(i).Cells(1).Value = dgiHydrology.discharge(i)
-            dgv.Rows(i).Cells(2).Value = dgiHydrology.Probability(i)
-            dgv.Rows(i).Cells(3).Value = dgiHydrology.indexRiverReach(i)
+        dgvHydrology.RowCount = Math.Max(2, HydrologyLocal.nXHY + 1)
+        dgvHydrology.ColumnCount = 4
+        For i = 0 To HydrologyLocal.nXHY - 1
+            dgvHydrology.Rows(i).HeaderCell.Value = CStr(i + 1)
+            dgvHydrology.Rows(i).Cells(0).Value = HydrologyLocal.description(i)
+            dgvHydrology.Rows(i).Cells(1).Value = HydrologyLocal.discharge(i)
+            dgvHydrology.Rows(i).Cells(2).Value = HydrologyLocal.Probability(i)
+            dgvHydrology.Rows(i).Cells(3).Value = HydrologyLocal.indexRiverReach(i)
         Next
         ' Rows past the data, before the new row, are blanked so that none keeps earlier values.
-        For i = dgiHydrology.nXHY To dgv.RowCount - 2
-            dgv.Rows(i).SetValues(New Object(dgv.ColumnCount - 1) {})
+        For i = HydrologyLocal.nXHY To dgvHydrology.RowCount - 2
+            dgvHydrology.Rows(i).SetValues(New Object(dgvHydrology.ColumnCount - 1) {})
         Next
 
 
-        With dgv
+        With dgvHydrology
             .RowHeadersWidth = 90
             .Columns(0).Width = 90
             .Columns(1).Width = 90
@@ -115,18 +111,18 @@ Public Class fm4Hydrology
         End While
         FileClose(1)
 
-        ' The array is 1-based: up(0) stays unused and up(1) to up(j) hold the file lines in
-        ' order.
-        Dim up(0 To j) As String
+        ' The array is 1-based: lines(0) stays unused and lines(1) to lines(j) hold the file
+        ' lines in order.
+        Dim lines(0 To j) As String
         FileOpen(1, CFilename, OpenMode.Input)
         For i = 1 To j
-            up(i) = LineInput(1)
+            lines(i) = LineInput(1)
         Next i
         Dim k As Integer
         k = 0
         Try
             MsgBox(OpenFileDialog1.FileName)
-            Call ReadHydrology(k, up, HydrologyLocal, PRIN)
+            Call ReadHydrology(k, lines, HydrologyLocal, PRIN)
         Catch ex As Exception
             MsgBox("error opening file.")
             ' The history keeps what it held, and the form shows its current entry again.
@@ -206,8 +202,7 @@ Public Class fm4Hydrology
 
         ' unhide main menu after this form is set
         Me.Close()
-        Dim f0 = fm0SRHMMainMenu
-        With f0
+        With fm0SRHMMainMenu
             .menuCheck.Enabled = True
             .menuRunSedimentCapacity.Enabled = False
             .MenuRunHydrology.Enabled = False
@@ -235,8 +230,7 @@ Public Class fm4Hydrology
         Else
             Dim theHydrology As cs4Hydrology
 
-            count = HydrologyArray.Count
-            For ii As Integer = count - 1 To current + 1 Step -1
+            For ii As Integer = HydrologyArray.Count - 1 To current + 1 Step -1
                 HydrologyArray.RemoveAt(ii)
             Next
             theHydrology = New cs4Hydrology
@@ -271,43 +265,41 @@ Public Class fm4Hydrology
         UndoToolStripMenuItem.Enabled = True
     End Sub
     Private Sub SaveVariables()
-        Dim dgiHydrology = HydrologyLocal
-        Dim dgv = dgvHydrology
         Dim ir As Integer
         ' Starts from the full grid row count and is cut down below at the first incomplete row.
-        dgiHydrology.nXHY = dgv.RowCount
+        HydrologyLocal.nXHY = dgvHydrology.RowCount
 
         ' ReDim gives nXHY + 1 elements because VB bounds are inclusive, and it drops old values;
         ' every kept row is refilled from the grid below. The arrays are only grown, never shrunk,
         ' so they may be longer than nXHY.
-        If dgiHydrology.discharge.Length < dgiHydrology.nXHY Then
-            ReDim dgiHydrology.description(dgiHydrology.nXHY)
-            ReDim dgiHydrology.discharge(dgiHydrology.nXHY)
-            ReDim dgiHydrology.Probability(dgiHydrology.nXHY)
-            ReDim dgiHydrology.indexRiverReach(dgiHydrology.nXHY)
+        If HydrologyLocal.discharge.Length < HydrologyLocal.nXHY Then
+            ReDim HydrologyLocal.description(HydrologyLocal.nXHY)
+            ReDim HydrologyLocal.discharge(HydrologyLocal.nXHY)
+            ReDim HydrologyLocal.Probability(HydrologyLocal.nXHY)
+            ReDim HydrologyLocal.indexRiverReach(HydrologyLocal.nXHY)
 
 
         End If
-        For i = 0 To dgiHydrology.nXHY - 1
-            If dgv.Rows(i).Cells(0) Is Nothing Or dgv.Rows(i).Cells(1) Is Nothing Then
-                dgiHydrology.nXHY = i
+        For i = 0 To HydrologyLocal.nXHY - 1
+            If dgvHydrology.Rows(i).Cells(0) Is Nothing Or dgvHydrology.Rows(i).Cells(1) Is Nothing Then
+                HydrologyLocal.nXHY = i
                 Exit For
             End If
 
             ' Reading stops at the first row with an empty description or discharge. For rows
             ' "A,10", "B,", "C,5", nXHY becomes 1 and row C is ignored.
-            If dgv.Rows(i).Cells(0).Value = "" Or CStr(dgv.Rows(i).Cells(1).Value) = "" Then
-                dgiHydrology.nXHY = i
+            If dgvHydrology.Rows(i).Cells(0).Value = "" Or CStr(dgvHydrology.Rows(i).Cells(1).Value) = "" Then
+                HydrologyLocal.nXHY = i
                 Exit For
             End If
 
-            dgiHydrology.description(i) = dgv.Rows(i).Cells(0).Value
-            dgiHydrology.description(i) = replaceWhitespace(dgiHydrology.description(i))
+            HydrologyLocal.description(i) = dgvHydrology.Rows(i).Cells(0).Value
+            HydrologyLocal.description(i) = replaceWhitespace(HydrologyLocal.description(i))
             ' Val reads the leading number and yields 0 for text, so "12abc" becomes 12 and "abc"
             ' becomes 0.
-            dgiHydrology.discharge(i) = Val(dgv.Rows(i).Cells(1).Value)
-            dgiHydrology.Probability(i) = Val(dgv.Rows(i).Cells(2).Value)
-            dgiHydrology.indexRiverReach(i) = Val(dgv.Rows(i).Cells(3).Value)
+            HydrologyLocal.discharge(i) = Val(dgvHydrology.Rows(i).Cells(1).Value)
+            HydrologyLocal.Probability(i) = Val(dgvHydrology.Rows(i).Cells(2).Value)
+            HydrologyLocal.indexRiverReach(i) = Val(dgvHydrology.Rows(i).Cells(3).Value)
 
         Next
     End Sub

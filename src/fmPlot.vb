@@ -750,7 +750,7 @@ Public Class fmPlot
     ''' with the current axis limits, and MouseUp uses those bounds for the add-point check.
     ''' </summary>
     Private Function visualToPhysical(ByVal xVisual As Integer, ByVal yVisual As Integer) As PointF
-        Dim pointReturn As PointF = New System.Drawing.Point
+        Dim pointReturn As PointF = New PointF
         xMax = myPane.XAxis.Scale.Max
         xMin = myPane.XAxis.Scale.Min
         yMax = myPane.YAxis.Scale.Max
