@@ -610,7 +610,7 @@ Module Functions_mod
         End If
 
         Dim startCell As DataGridViewCell = GetStartCell(dataGridView1)
-        Dim clipboardResult As String(,) = Dictionary(Clipboard.GetText())
+        Dim clipboardResult As String(,) = ClipboardTable(Clipboard.GetText())
 
         Dim iRowIndex As Integer = startCell.RowIndex
         Dim iColumnIndex As Integer = startCell.ColumnIndex
@@ -670,15 +670,15 @@ Module Functions_mod
         Next
     End Sub
 
-    Public Function Dictionary(ByVal clipboardValue As String) As String(,)
+    Public Function ClipboardTable(ByVal clipboardValue As String) As String(,)
 
-        Dim dict(1, 1) As String
+        Dim table(1, 1) As String
 
         Dim lines = clipboardValue.Split(vbCr)
         Dim rows = lines.Length
         Dim columns = 1
 
-        ReDim dict(rows - 1, columns - 1)
+        ReDim table(rows - 1, columns - 1)
         For x = 0 To lines.Length - 1
             Dim line = lines(x)
             Dim cells = line.Split(vbTab)
@@ -686,16 +686,16 @@ Module Functions_mod
                 columns = cells.Length
                 ' ReDim Preserve may only resize the last dimension, which is why columns are the
                 ' second index. Cells beyond a shorter line stay Nothing.
-                ReDim Preserve dict(rows - 1, columns - 1)
+                ReDim Preserve table(rows - 1, columns - 1)
             End If
             For y = 0 To cells.Length - 1
                 ' Lines are split on CR only, so a CRLF leaves an LF at the start of the next
                 ' line, and Trim removes it. A trailing line break yields a last row of empty
                 ' strings.
-                dict(x, y) = cells(y).Trim()
+                table(x, y) = cells(y).Trim()
             Next
         Next
-        Dictionary = dict
+        ClipboardTable = table
     End Function
     Public Function GetStartCell(ByVal dgView As DataGridView) As DataGridViewCell
 

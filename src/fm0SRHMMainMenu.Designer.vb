@@ -44,7 +44,7 @@ Partial Class fm0SRHMMainMenu
     Friend WithEvents menuOpenProject As System.Windows.Forms.MenuItem
     Friend WithEvents menuSaveProject As System.Windows.Forms.MenuItem
     Friend WithEvents menuSaveProjectAs As System.Windows.Forms.MenuItem
-    Friend WithEvents menuDeteteProject As System.Windows.Forms.MenuItem
+    Friend WithEvents menuDeleteProject As System.Windows.Forms.MenuItem
     Friend WithEvents menuExit As System.Windows.Forms.MenuItem
     Friend WithEvents menuModelParameters As System.Windows.Forms.MenuItem
     Friend WithEvents menuFlow As System.Windows.Forms.MenuItem
@@ -72,7 +72,7 @@ Partial Class fm0SRHMMainMenu
         Me.MenuItem27 = New System.Windows.Forms.MenuItem()
         Me.menuSaveProject = New System.Windows.Forms.MenuItem()
         Me.menuSaveProjectAs = New System.Windows.Forms.MenuItem()
-        Me.menuDeteteProject = New System.Windows.Forms.MenuItem()
+        Me.menuDeleteProject = New System.Windows.Forms.MenuItem()
         Me.MenuItem29 = New System.Windows.Forms.MenuItem()
         Me.menuInput = New System.Windows.Forms.MenuItem()
         Me.MenuExport = New System.Windows.Forms.MenuItem()
@@ -116,7 +116,7 @@ Partial Class fm0SRHMMainMenu
         'miFile
         '
         Me.miFile.Index = 0
-        Me.miFile.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.menuNewProject, Me.menuOpenProject, Me.MenuItem27, Me.menuSaveProject, Me.menuSaveProjectAs, Me.menuDeteteProject, Me.MenuItem29, Me.menuInput, Me.MenuExport, Me.MenuItem28, Me.menuExportResults, Me.menuExportCapacityTecplot, Me.MenuExportAnnualLoadTecplot, Me.MenuItem3, Me.menuExit})
+        Me.miFile.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.menuNewProject, Me.menuOpenProject, Me.MenuItem27, Me.menuSaveProject, Me.menuSaveProjectAs, Me.menuDeleteProject, Me.MenuItem29, Me.menuInput, Me.MenuExport, Me.MenuItem28, Me.menuExportResults, Me.menuExportCapacityTecplot, Me.MenuExportAnnualLoadTecplot, Me.MenuItem3, Me.menuExit})
         Me.miFile.Text = "File"
         '
         'menuNewProject
@@ -147,11 +147,11 @@ Partial Class fm0SRHMMainMenu
         Me.menuSaveProjectAs.Index = 4
         Me.menuSaveProjectAs.Text = "Save Project As"
         '
-        'menuDeteteProject
+        'menuDeleteProject
         '
-        Me.menuDeteteProject.Index = 5
-        Me.menuDeteteProject.Shortcut = System.Windows.Forms.Shortcut.CtrlDel
-        Me.menuDeteteProject.Text = "Delete Project"
+        Me.menuDeleteProject.Index = 5
+        Me.menuDeleteProject.Shortcut = System.Windows.Forms.Shortcut.CtrlDel
+        Me.menuDeleteProject.Text = "Delete Project"
         '
         'MenuItem29
         '

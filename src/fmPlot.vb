@@ -784,7 +784,7 @@ Public Class fmPlot
     ''' <summary>
     ''' Copies the form's client area as shown on screen into a bitmap of the same size.
     ''' </summary>
-    Public Function CaptureForm1() As Bitmap
+    Public Function CaptureForm() As Bitmap
         Dim formGraphics As Graphics = Me.CreateGraphics()
         Dim captureBitmap As Bitmap = New Bitmap(Me.ClientRectangle.Width, Me.ClientRectangle.Height, formGraphics)
         Dim captureGraphics As Graphics = Graphics.FromImage(captureBitmap)
@@ -817,13 +817,13 @@ Public Class fmPlot
     End Sub
 
     Private Sub PrintPreviewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewToolStripMenuItem.Click
-        Dim printDialog1 As New PrintPreviewDialog()
+        Dim printPreviewDialog1 As New PrintPreviewDialog()
         ' Mono's preview leaves its own controller on the document; Print needs the one it had.
         Dim controller As PrintController = Me.PrintDocument1.PrintController
-        Me.img = Me.CaptureForm1
+        Me.img = Me.CaptureForm
 
-        printDialog1.Document = Me.PrintDocument1
-        Dim previewed As DialogResult = printDialog1.ShowDialog()
+        printPreviewDialog1.Document = Me.PrintDocument1
+        Dim previewed As DialogResult = printPreviewDialog1.ShowDialog()
         Me.PrintDocument1.PrintController = controller
         If (previewed = DialogResult.OK) Then
             Me.PrintDocument1.Print()
@@ -834,7 +834,7 @@ Public Class fmPlot
 
     Private Sub PrintToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolStripMenuItem1.Click
         Dim printDialog1 As New PrintDialog()
-        Me.img = CaptureForm1()
+        Me.img = CaptureForm()
         With printDialog1
             .PrinterSettings = Me.PrintDocument1.PrinterSettings
         End With
@@ -862,7 +862,7 @@ Public Class fmPlot
     Private Sub ExportFigureToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportFigureToolStripMenuItem.Click
         Me.SaveFileDialog1.Filter = "All Image Formats(*.gif,*.bmp,*.jpg,*.wmf)|*.gif|Graphic Interchange Format(*.GIF)|*.gif|Windows Bitmap(*.BMP)|*.bmp|JPEG File Interchange Format (*.jpg,*.jpeg)|*.jpg"
         Dim FileName As String
-        Dim img As Bitmap = Me.CaptureForm1
+        Dim img As Bitmap = Me.CaptureForm
         ' A cancelled dialog keeps its last file name, so only OK names the file.
         If Me.SaveFileDialog1.ShowDialog() = DialogResult.OK Then FileName = Me.SaveFileDialog1.FileName Else FileName = ""
         If Not FileName = "" Then

@@ -1507,9 +1507,8 @@ Module transport_capacity_mod
         eps = 1.0E-14
         fpmin = 1.0E-30
 
-        ' CLAYMAX (0.15) is reused as the switch point on x². The series runs below it and the
-        ' continued fraction at or above it.
-        If (xsq < CLAYMAX) Then
+        ' The series runs below 0.15 on x² and the continued fraction at or above it.
+        If (xsq < 0.15) Then
             'Series representation
             a = 0.5
             b = 2.0
@@ -1559,7 +1558,7 @@ Module transport_capacity_mod
         ' The function works on |x| and restores the sign at the end. |x| above 2 returns 1, and x
         ' = 1 gives 0.8451.
         y = Math.Abs(x)
-        If y <= CLAYMAX Then
+        If y <= 0.15 Then
             ErrorFunction = 1.12838 * y
         ElseIf y <= 1.5 Then
             ErrorFunction = -0.0198 + y * (1.2911 - 0.4262 * y)
